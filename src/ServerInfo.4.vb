@@ -1,19 +1,4 @@
 Partial Friend Class ServerInfo
-    ''' <summary>
-    ''' The public properties hold HTML list-item fragments once the Get and Test methods have run,
-    ''' and DTParameters gathers the items that AddParam produces. Each method first stores the raw
-    ''' file text in its property and then replaces it with the HTML.
-    ''' </summary>
-    Public Property DTParameters As Object
-    Public Property MSDData As Object
-    Public Property AutoRemirror As Object
-    Public Property ClusterNode As Object
-    Public Property DoubletakeVersion As Object
-    Public Property FilterInfo As Object
-    Public Property IPConfig As Object
-    Public Property TestCons As Object
-    Public Property ThreeGBSwitch As Object
-
     Public Function AddParam(ByVal strParam, ByVal strLine)
         ' The anchor is the text before the first space. strParam must contain a space, or Left
         ' gets -1 and throws.

@@ -6,11 +6,7 @@ Imports System.Data.SqlClient
 Partial Class ServerInfo
 
 #Region "Properties"
-    Public Property BrowserText()
-    Public Property EventLogsToOpen()
     Public Property GalmeRixPath()
-    Public Property IsSource()
-    Public Property DCRetryList()
 #End Region
 
 #Region "Public Methods"
@@ -70,13 +66,13 @@ Partial Class ServerInfo
 
     Public Sub ReplaceUNC()
         ' InStr returns 0 when not found, and the literals are lowercase to match the LCase path.
-        If InStr(LCase(GalmeRixPath), "\\fileserver.example\ftpsite\ftp-inprogress\active tickets") Or _
-           InStr(LCase(GalmeRixPath), "\\fileserver.example\data\ftp\ftp-inprogress\active tickets") Then
+        If InStr(LCase(DTInfoPath), "\\fileserver.example\ftpsite\ftp-inprogress\active tickets") Or _
+           InStr(LCase(DTInfoPath), "\\fileserver.example\data\ftp\ftp-inprogress\active tickets") Then
             If GetDriveMappedToFtpSite() <> "" Then
                 ' Both forms are replaced, case-insensitively. Only the one present changes
                 ' anything, and the rest of the path keeps its casing.
-                GalmeRixPath = Replace(GalmeRixPath, "\\fileserver.example\ftpsite\ftp-inprogress\active tickets", GetDriveMappedToFtpSite, , , vbTextCompare)
-                GalmeRixPath = Replace(GalmeRixPath, "\\fileserver.example\data\ftp\ftp-inprogress\active tickets", GetDriveMappedToFtpSite, , , vbTextCompare)
+                DTInfoPath = Replace(DTInfoPath, "\\fileserver.example\ftpsite\ftp-inprogress\active tickets", GetDriveMappedToFtpSite, , , vbTextCompare)
+                DTInfoPath = Replace(DTInfoPath, "\\fileserver.example\data\ftp\ftp-inprogress\active tickets", GetDriveMappedToFtpSite, , , vbTextCompare)
             Else
                 If My.Settings.DriveMapWarning Then
                     Select Case MsgBox("You don't seem to have a drive mapped to ""\\fileserver.example\data\ftp\ftp-inprogress\Active Tickets.""  Event logs at this location will not be loaded in the built-in viewer unless a drive is mapped." & _
@@ -180,7 +176,7 @@ Partial Class ServerInfo
     Public Sub ReformatClusterReport(ByVal file As String)
         ' The report is appended, so an existing output file means it was already reformatted.
         ' Reformatting again would duplicate it.
-        If System.IO.File.Exists(GalmeRixPath & "\~ClusterReport.txt") Then Exit Sub
+        If System.IO.File.Exists(DTInfoPath & "\~ClusterReport.txt") Then Exit Sub
         If GetFileSize(file) < 200 Then Exit Sub
         frmMain.StatusStripLabel.Text = "Reformatting the cluster report..."
         frmMain.Refresh()
@@ -207,7 +203,7 @@ Partial Class ServerInfo
             ' Each line is prefixed with a newline, so the output starts with an empty line.
             output &= vbNewLine & newline
         Loop
-        System.IO.File.AppendAllText(GalmeRixPath & "\~ClusterReport.txt", output)
+        System.IO.File.AppendAllText(DTInfoPath & "\~ClusterReport.txt", output)
 
     End Sub
 

@@ -180,7 +180,79 @@ Partial Friend Class ServerInfo
         BuildFileMenu()
     End Sub
 
+    ''' <summary>
+    ''' Gives the side's context menu one item whose dropdown lists the folder's top-level files.
+    ''' Each entry is named with its file's path, which FileMenuClickHandler opens; the list is
+    ''' rebuilt on each call, so new files such as converted statistics appear.
+    ''' </summary>
+    Public Sub BuildFileMenu()
+        Dim cms As ContextMenuStrip = IIf(IsSource, frmMain.cmsSource, frmMain.cmsTarget)
+        Dim strName As String = IIf(IsSource, "miSourceFiles", "miTargetFiles")
+        Dim miFiles As ToolStripMenuItem = Nothing
+        For Each Item As ToolStripMenuItem In cms.Items
+            If Item.Name = strName Then miFiles = Item
+        Next
+        If miFiles Is Nothing Then
+            miFiles = New ToolStripMenuItem("All F&iles")
+            miFiles.Name = strName
+            cms.Items.Add(miFiles)
+        End If
+        miFiles.DropDownItems.Clear()
+        Dim arrFiles() As String = Directory.GetFiles(DTInfoPath, "*", SearchOption.TopDirectoryOnly)
+        Array.Sort(arrFiles, StringComparer.OrdinalIgnoreCase)
+        For Each strFile As String In arrFiles
+            Dim mi As New ToolStripMenuItem(Path.GetFileName(strFile))
+            mi.Name = strFile
+            AddHandler mi.Click, AddressOf frmMain.FileMenuClickHandler
+            miFiles.DropDownItems.Add(mi)
+        Next
+        miFiles.Enabled = arrFiles.Length > 0
+    End Sub
+
+    ''' <summary>
+    ''' Joins the folder's dtlog files, oldest first, into dtlogs-all.dtl. An existing combined
+    ''' file is left alone, as the cluster-log steps leave theirs.
+    ''' </summary>
+    Private Sub OneBigDtLog()
+        Dim strOutput As String = DTInfoPath & "\dtlogs-all.dtl"
+        If System.IO.File.Exists(strOutput) Then Exit Sub
+        Dim arrFiles As ArrayList = frmMain.GetFilesSortedByDate(DTInfoPath, "*dtlog*.dtl")
+        If arrFiles.Count = 0 Then Exit Sub
+        Dim sb As New StringBuilder()
+        For Each strFile As String In arrFiles
+            Dim strText As String = My.Computer.FileSystem.ReadAllText(strFile)
+            sb.Append(strText)
+            If Not strText.EndsWith(vbLf) Then sb.Append(vbCrLf)
+        Next
+        System.IO.File.WriteAllText(strOutput, sb.ToString())
+    End Sub
+
     Private Sub GetBackupJobs()
+        Dim strLink As String = WriteJobsPage("*Job????????-????-????-????-????????????.xml", "AnalystBackupJobs.html", "Backup Jobs")
+        If strLink <> "" Then BackupJobs = strLink
+    End Sub
+
+    ''' <summary>
+    ''' Hyper-V job files are named *HVJob_ plus a GUID, which the backup pattern does not match.
+    ''' </summary>
+    Private Sub GetHVJobs()
+        Dim strLink As String = WriteJobsPage("*HVJob_????????-????-????-????-????????????.xml", "AnalystHVJobs.html", "Hyper-V Jobs")
+        If strLink <> "" Then HVJobs = strLink
+    End Sub
+
+    ''' <summary>
+    ''' VRA job files are named *VRAJob_ plus a GUID, which the backup pattern does not match.
+    ''' </summary>
+    Private Sub GetVRAJobs()
+        Dim strLink As String = WriteJobsPage("*VRAJob_????????-????-????-????-????????????.xml", "AnalystVRAJobs.html", "VRA Jobs")
+        If strLink <> "" Then VRAJobs = strLink
+    End Sub
+
+    ''' <summary>
+    ''' Writes strPage in DTInfoPath from the job files that match strPattern and returns the
+    ''' report's link item for it, or "" when no job file added anything and no page is written.
+    ''' </summary>
+    Private Function WriteJobsPage(ByVal strPattern As String, ByVal strPage As String, ByVal strTitle As String) As String
         Dim sTmp As String = ""
         Dim doc As XmlDocument = New XmlDocument()
         ' With no resolver, Load does not fetch DTDs or external entities named in the collected
@@ -195,9 +267,9 @@ Partial Friend Class ServerInfo
 
         Header = "<table cellpadding=20><tr><td valign=top><b><nobr>Source Servers</nobr></b><hr>" & vbCrLf
 
-        ' Each ? matches exactly one character, so only names ending in "Job" plus an 8-4-4-4-12
-        ' GUID and ".xml" are read.
-        For Each sPath As String In Directory.GetFiles(DTInfoPath, "*Job????????-????-????-????-????????????.xml", SearchOption.TopDirectoryOnly)
+        ' Each ? matches exactly one character, so only names ending in the pattern's prefix plus an
+        ' 8-4-4-4-12 GUID and ".xml" are read.
+        For Each sPath As String In Directory.GetFiles(DTInfoPath, strPattern, SearchOption.TopDirectoryOnly)
             Try
                 ' One XmlDocument is reused for every file. Load replaces its previous content.
                 doc.Load(sPath)
@@ -270,8 +342,7 @@ Partial Friend Class ServerInfo
             Catch ex As Exception
             End Try
         Next
-        ' If no job file added anything, no page is written and BackupJobs keeps its earlier
-        ' value.
+        ' If no job file added anything, no page is written and the caller keeps its earlier value.
         If sTmp <> "" Then
             ' This sorts the whole anchor strings, and they share one prefix. The list is
             ' therefore ordered by the encoded SourceName plus Suffix, not by the upper-cased name
@@ -305,11 +376,12 @@ vbTab & "if (document.all(i).id != '') document.all(i).style.display = 'none';" 
 "</head>" & vbCrLf & _
 "<body>" & Header & "<td>" & sTmp & "</td></tr></table></body></html>"
             ' This overwrites any earlier page in the same folder.
-            My.Computer.FileSystem.WriteAllText(DTInfoPath & "\" & "AnalystBackupJobs.html", sTmp, False)
-            ' The link is relative, so it only resolves from a page in DTInfoPath.
-            BackupJobs = "<li><a href='AnalystBackupJobs.html'><b>Backup Jobs</b></a>"
+            My.Computer.FileSystem.WriteAllText(DTInfoPath & "\" & strPage, sTmp, False)
         End If
-    End Sub
+        If sTmp = "" Then Return ""
+        ' The link is relative, so it only resolves from a page in DTInfoPath.
+        Return "<li><a href='" & strPage & "'><b>" & strTitle & "</b></a>"
+    End Function
 
     Private Shared Function JsStringEncode(ByVal value As String) As String
         Dim sb As New StringBuilder()

@@ -10,8 +10,6 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
 #Region "Command Line Stuff"
-    Private Declare Auto Function SendMessage Lib "user32.dll" (ByVal hWnd As IntPtr, ByVal Msg As Int32, ByVal wParam As IntPtr, ByVal lParam As IntPtr) As Integer
-    Const WM_COPYDATA As Int32 = &H4A
 
     Private Sub frmMain_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragOver
         Dim ObjectDragged As DataObject = e.Data
@@ -472,15 +470,15 @@ Partial Public Class frmMain
             Catch ex As Exception
             End Try
             ' Process.Start does not wait, so the two conversions per file can run at the same
-            ' time. The tool path is quoted to allow spaces.
-            Process.Start("""" & strTool & """", strArgs)
+            ' time. The tool path is passed bare, which also allows spaces.
+            Process.Start(strTool, strArgs)
             strOut = Microsoft.VisualBasic.Left(strStat, Len(strStat) - 4) & "-target.csv"
             strArgs = " -p -f """ & strStat & """ -st """ & strOut & """"
             Try
                 My.Computer.FileSystem.DeleteFile(strOut)
             Catch ex As Exception
             End Try
-            Process.Start("""" & strTool & """", strArgs)
+            Process.Start(strTool, strArgs)
 
         Next
     End Sub

@@ -325,7 +325,7 @@ Partial Public Class frmMain
         fiFileToCheck = Nothing
 
         If strOutput <> "" Then
-            System.Diagnostics.Process.Start("""" & strOutput & """")
+            System.Diagnostics.Process.Start(strOutput)
         Else : MsgBox("Couldn't find any dtlog files at " & strLocationToCheck)
         End If
 
@@ -353,7 +353,7 @@ Partial Public Class frmMain
 
         For Each foundFile As String In m_exists
 
-            System.Diagnostics.Process.Start("""" & foundFile & """")
+            System.Diagnostics.Process.Start(foundFile)
 
         Next
 
@@ -370,14 +370,14 @@ Partial Public Class frmMain
         RunFile("dtcheck", False)
     End Sub
     Private Sub miSourceOpenDirectory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miSourceOpenDirectory.Click
-        System.Diagnostics.Process.Start("""" & txtSourcePath.Text & """")
+        System.Diagnostics.Process.Start(txtSourcePath.Text)
     End Sub
 
     ''' <summary>
-    ''' Opens the target folder in the shell; the quotes keep a path with spaces as one argument.
+    ''' Opens the target folder in the shell; the bare path stays one argument even with spaces.
     ''' </summary>
     Private Sub OpenDirectoryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetOpenDirectory.Click
-        System.Diagnostics.Process.Start("""" & txtTargetPath.Text & """")
+        System.Diagnostics.Process.Start(txtTargetPath.Text)
     End Sub
 
     ''' <summary>

@@ -1,0 +1,28 @@
+' Stand-in for the outside programs the program starts (dtstat, rsviewer, stsviewer, excel,
+' notepad): copied under each of those names. The statistics (.sts) and replication set (.db)
+' formats are the product's own and unknown here, so their rows are taken as text.
+'   -p -f IN -s OUT / -p -f IN -st OUT   writes OUT from IN as UTF-16 lines, each ended by a comma
+'   /e IN OUT                            writes OUT from IN
+'   anything else                        reports the file it was asked to show
+Imports System.Text
+
+Module Program
+
+    Function Main(ByVal args As String()) As Integer
+        Dim strName As String = Path.GetFileNameWithoutExtension(Environment.GetCommandLineArgs()(0))
+        Try
+            If args.Length = 6 AndAlso args(0) = "-p" AndAlso args(1) = "-f" AndAlso (args(4) = "-s" OrElse args(4) = "-st") Then
+                File.WriteAllLines(args(5), File.ReadAllLines(args(3)).Select(Function(l) l.TrimEnd(","c) & ","), Encoding.Unicode)
+            ElseIf args.Length = 3 AndAlso LCase(args(0)) = "/e" Then
+                File.WriteAllLines(args(2), File.ReadAllLines(args(1)))
+            Else
+                Console.WriteLine(strName & ": asked to show " & If(args.Length = 0, "(no file)", String.Join(" ", args)))
+            End If
+            Return 0
+        Catch ex As Exception
+            Console.Error.WriteLine(strName & ": " & ex.Message)
+            Return 1
+        End Try
+    End Function
+
+End Module
