@@ -257,9 +257,9 @@ Partial Class ServerInfo
         ' Takes the last space-separated token and drops its first two characters ("0x"). For
         ' example, "State REG_DWORD 0x00000401" gives "00000401", which is 1025.
         strText = Trim(strText)
-        strText = StrReverse(strText)
+        strText = Strings.StrReverse(strText)
         strText = Microsoft.VisualBasic.Left(strText, InStr(strText, " ", CompareMethod.Binary))
-        strText = Trim(StrReverse(strText))
+        strText = Trim(Strings.StrReverse(strText))
         strText = Microsoft.VisualBasic.Right(strText, Len(strText) - 2)
         intNumber = CType("&h" & strText, UInt32)
 
@@ -269,7 +269,7 @@ Partial Class ServerInfo
 
         ' Reversed so that character n+1 is bit n, then padded with zeros to 32 characters. 0x401
         ' sets bits 0 and 10, which gives "(Mirroring) (Disconnected)".
-        strReverse = StrReverse(Convert.ToString(intNumber, 2))                 'converts number to a flag string of binary
+        strReverse = Strings.StrReverse(Convert.ToString(intNumber, 2))                 'converts number to a flag string of binary
         strReverse = Microsoft.VisualBasic.Right(strReverse, 32)
         strReverse = strReverse & StrDup((32 - Len(strReverse)), "0")
         strTargetState = "Target State: 0x" & strText

@@ -1,0 +1,107 @@
+Imports System.Reflection
+Imports System.Threading
+Imports System.Runtime.ExceptionServices
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs test bodies on one UI thread with a message loop, so the program's default form instance,
+''' its BackgroundWorkers and Invoke calls behave as in the running program.
+''' </summary>
+Friend Module Ui
+    Private objThread As Thread
+    Private objControl As Control
+    Private ReadOnly objReady As New ManualResetEventSlim()
+
+    Public Sub Run(ByVal body As Action)
+        If objThread Is Nothing Then
+            objThread = New Thread(Sub()
+                                       Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
+                                       objControl = New Control()
+                                       objControl.CreateControl()
+                                       Dim h As IntPtr = objControl.Handle
+                                       objReady.Set()
+                                       Application.Run()
+                                   End Sub)
+            objThread.SetApartmentState(ApartmentState.STA)
+            objThread.IsBackground = True
+            objThread.Start()
+            objReady.Wait()
+        End If
+        Dim err As Exception = Nothing
+        objControl.Invoke(New MethodInvoker(Sub()
+                                                Try
+                                                    body()
+                                                Catch ex As Exception
+                                                    err = ex
+                                                End Try
+                                            End Sub))
+        If err IsNot Nothing Then ExceptionDispatchInfo.Capture(err).Throw()
+    End Sub
+
+    ''' <summary>Pumps messages until cond holds; False when it still fails after the timeout.</summary>
+    Public Function WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal seconds As Integer = 30) As Boolean
+        Dim sw As Stopwatch = Stopwatch.StartNew()
+        Do Until cond()
+            If sw.Elapsed.TotalSeconds > seconds Then Return False
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>The program's own My.Settings.</summary>
+    Public ReadOnly Property Settings As WindowsApplication1.My.MySettings
+        Get
+            Return WindowsApplication1.My.MySettings.Default
+        End Get
+    End Property
+
+    ''' <summary>The program's main form, shown once, as My.Forms hands it out.</summary>
+    Public Function MainForm() As WindowsApplication1.frmMain
+        Dim f As WindowsApplication1.frmMain = WindowsApplication1.My.MyProject.Forms.frmMain
+        If Not f.Visible Then f.Show()
+        Return f
+    End Function
+
+    ''' <summary>Calls one of the form's own (private) methods, as its handlers do.</summary>
+    Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Dim m As MethodInfo = target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)
+        Try
+            Return m.Invoke(target, args)
+        Catch ex As TargetInvocationException
+            ExceptionDispatchInfo.Capture(ex.InnerException).Throw()
+            Return Nothing
+        End Try
+    End Function
+
+    ''' <summary>Resets the settings and both sides, so each test starts from the program's defaults.</summary>
+    Public Function FreshForm() As WindowsApplication1.frmMain
+        Settings.Reset()
+        Dim f As WindowsApplication1.frmMain = MainForm()
+        f.ClearSource()
+        f.ClearTarget()
+        Return f
+    End Function
+
+    ''' <summary>A fresh copy of tests/data/DTInfo in a new temporary folder.</summary>
+    Public Function SampleCopy(Optional ByVal name As String = "DTInfo") As String
+        Dim strRoot As String = Path.Combine(Path.GetTempPath(), "dtinfo-tests", Guid.NewGuid().ToString("N"))
+        Dim strDir As String = Path.Combine(strRoot, name)
+        Directory.CreateDirectory(strDir)
+        For Each f As String In Directory.GetFiles(DataDir())
+            File.Copy(f, Path.Combine(strDir, Path.GetFileName(f)))
+        Next
+        File.SetLastWriteTime(Path.Combine(strDir, "SRV1_dtlog1.dtl"), New DateTime(2026, 12, 14, 9, 20, 0))
+        File.SetLastWriteTime(Path.Combine(strDir, "SRV1_dtlog2.dtl"), New DateTime(2026, 12, 14, 10, 40, 0))
+        Return strDir
+    End Function
+
+    Public Function DataDir() As String
+        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until Directory.Exists(Path.Combine(d.FullName, "data", "DTInfo"))
+            d = d.Parent
+        Loop
+        Return Path.Combine(d.FullName, "data", "DTInfo")
+    End Function
+End Module
