@@ -27,10 +27,11 @@ Partial Friend Class ServerInfo
         frmMain.Refresh()
         ' AutoRemirror is set by FindNonDefaultParams, so MineDTCheck must run before this check.
         If (ExchangeInstalled <> "" Or SQLInstalled <> "") And (AutoRemirror = "3" Or AutoRemirror = "4") Then
-            ' These search strings must match the text produced for the AutoRemirror suffixes
-            ' below. If either side changes, the red highlight silently stops appearing.
-            DTParameters = Replace(DTParameters, "AutoRemirror: 3 (diff, NO checksum)", "<font color=red>AutoRemirror: 3 (diff, NO checksum)<br>This needs to be full or difference w/ checksum on a database or email server!</font>")
-            DTParameters = Replace(DTParameters, "AutoRemirror: 4 (diff, only if newer)", "<font color=red>AutoRemirror: 4 (diff, only if newer)<br>This needs to be full or difference w/ checksum on a database or email server!</font>")
+            ' These search strings must match the text AddParam produces for the AutoRemirror
+            ' suffixes: the name's anchor, then the value. If either side changes, the red
+            ' highlight silently stops appearing.
+            DTParameters = Replace(DTParameters, "AutoRemirror</a>: 3 (diff, NO checksum)", "AutoRemirror</a>: <font color=red>3 (diff, NO checksum)<br>This needs to be full or difference w/ checksum on a database or email server!</font>")
+            DTParameters = Replace(DTParameters, "AutoRemirror</a>: 4 (diff, only if newer)", "AutoRemirror</a>: <font color=red>4 (diff, only if newer)<br>This needs to be full or difference w/ checksum on a database or email server!</font>")
         End If
     End Sub
 

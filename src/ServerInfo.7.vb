@@ -118,7 +118,7 @@ Partial Friend Class ServerInfo
             frmMain.miSourceDeleteFiles.Enabled = True
         End If
 
-        If Directory.GetFiles(DTInfoPath, "*MSDReport.nfo").Length > 0 Then
+        If Directory.GetFiles(DTInfoPath, "*msdreport.nfo").Length > 0 Then
             If IsSource = False Then
                 frmMain.miTargetOpenSysInfo.Enabled = True
             End If
@@ -128,7 +128,7 @@ Partial Friend Class ServerInfo
             End If
         End If
 
-        If Directory.GetFiles(DTInfoPath, "*DTCheck.txt").Length > 0 Then
+        If Directory.GetFiles(DTInfoPath, "*dtcheck.txt").Length > 0 Then
             If IsSource = True Then
                 frmMain.miSourceOpenDTCheck.Enabled = True
             End If

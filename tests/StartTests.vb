@@ -5,6 +5,7 @@ Public Class StartTests
     <Fact>
     Public Sub StartRestoresTheWindowAndLaysOutThePanes()
         Ui.Run(Sub()
+                   WindowsApplication1.My.MyProject.Forms.frmMain = Nothing
                    Ui.Settings.Reset()
                    Ui.Settings.Top = 40
                    Ui.Settings.Left = 30

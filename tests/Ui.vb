@@ -17,6 +17,7 @@ Friend Module Ui
         If objThread Is Nothing Then
             objThread = New Thread(Sub()
                                        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
+                                       ProgramIdentity()
                                        objControl = New Control()
                                        objControl.CreateControl()
                                        Dim h As IntPtr = objControl.Handle
@@ -37,6 +38,19 @@ Friend Module Ui
                                                 End Try
                                             End Sub))
         If err IsNot Nothing Then ExceptionDispatchInfo.Capture(err).Throw()
+    End Sub
+
+    ''' <summary>
+    ''' The test host is the entry assembly here: the program's My.Application is pointed back at the
+    ''' program's own assembly (its folder holds ClusterProps.xml and the tools) and gets no arguments.
+    ''' </summary>
+    Private Sub ProgramIdentity()
+        Dim app As Object = WindowsApplication1.My.MyProject.Application
+        Dim bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        GetType(Microsoft.VisualBasic.ApplicationServices.ApplicationBase).GetField("m_AssemblyInfo", bf).SetValue(app,
+            New Microsoft.VisualBasic.ApplicationServices.AssemblyInfo(GetType(WindowsApplication1.frmMain).Assembly))
+        GetType(Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", bf).SetValue(app,
+            New List(Of String)().AsReadOnly())
     End Sub
 
     ''' <summary>Pumps messages until cond holds; False when it still fails after the timeout.</summary>
