@@ -53,6 +53,7 @@ Public Class ReportTests
                    Assert.True(all.IndexOf("Mirror started") < all.IndexOf("Queue growing"))
                    Assert.Contains("Error encountered while moving SPNs", Text(dir, "SRV1_dfolog.summarized.log"))
 
+                   Assert.Equal(report, f.wbSourceInfo.DocumentText)
                    Assert.Equal("SRV1", f.strSourceName)
                    Assert.Equal("5.2.1.1234", f.strSourceVersion)
                    Assert.Equal(dir, f.txtSourcePath.Text)

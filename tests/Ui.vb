@@ -15,6 +15,9 @@ Friend Module Ui
 
     Public Sub Run(ByVal body As Action)
         If objThread Is Nothing Then
+            ' The tests' browser host (tests/browser) keeps what each WebBrowser is given to show.
+            Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() KeepBrowsersFromFinalizers(Application.OpenForms.Cast(Of Control)())
             objThread = New Thread(Sub()
                                        Application.SetUnhandledExceptionMode(UnhandledExceptionMode.ThrowException)
                                        ProgramIdentity()
@@ -51,6 +54,14 @@ Friend Module Ui
             New Microsoft.VisualBasic.ApplicationServices.AssemblyInfo(GetType(WindowsApplication1.frmMain).Assembly))
         GetType(Microsoft.VisualBasic.ApplicationServices.ConsoleApplicationBase).GetProperty("InternalCommandLine", bf).SetValue(app,
             New List(Of String)().AsReadOnly())
+    End Sub
+
+    ' A browser still open at exit is not finalized: the host's shutdown call fails then.
+    Private Sub KeepBrowsersFromFinalizers(ByVal controls As IEnumerable(Of Control))
+        For Each c As Control In controls.ToList()
+            If TypeOf c Is WebBrowser Then GC.SuppressFinalize(c)
+            KeepBrowsersFromFinalizers(c.Controls.Cast(Of Control)())
+        Next
     End Sub
 
     ''' <summary>Pumps messages until cond holds; False when it still fails after the timeout.</summary>
