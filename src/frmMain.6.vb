@@ -548,9 +548,12 @@ Partial Public Class frmMain
 
         oStatsXls = oXLWorkBooks.Open(strXlsFilepath)
 
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(oXLWorkBooks)
+        ' Only a COM object holds a reference to release; ReleaseComObject throws for a managed one.
+        If System.Runtime.InteropServices.Marshal.IsComObject(oXL) Then
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(oXLWorkBooks)
+            System.Runtime.InteropServices.Marshal.ReleaseComObject(oXL)
+        End If
         oXLWorkBooks = Nothing
-        System.Runtime.InteropServices.Marshal.ReleaseComObject(oXL)
         oXL = Nothing
 
     End Sub

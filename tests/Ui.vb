@@ -89,6 +89,25 @@ Friend Module Ui
         Return f
     End Function
 
+    ''' <summary>
+    ''' Runs body while message boxes are answered with answer as a user would; returns their texts.
+    ''' </summary>
+    Public Function Answering(ByVal answer As DialogResult, ByVal body As Action) As List(Of String)
+        Dim texts As New List(Of String)
+        Using t As New System.Windows.Forms.Timer() With {.Interval = 100}
+            AddHandler t.Tick, Sub()
+                                   For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(fo) fo.GetType().Name.Contains("MessageBox")).ToList()
+                                       texts.Add(box.Text & " " & String.Join(" ", box.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).
+                                           Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) fi.GetValue(box))))
+                                       box.DialogResult = answer
+                                   Next
+                               End Sub
+            t.Start()
+            body()
+        End Using
+        Return texts
+    End Function
+
     ''' <summary>Calls one of the form's own (private) methods, as its handlers do.</summary>
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
         Dim m As MethodInfo = target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public)

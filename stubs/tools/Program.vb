@@ -4,6 +4,7 @@
 '   -p -f IN -s OUT / -p -f IN -st OUT   writes OUT from IN as UTF-16 lines, each ended by a comma
 '   /e IN OUT                            writes OUT from IN
 '   anything else                        reports the file it was asked to show
+' Each call is also noted, as its name and arguments, in the file that STANDIN_LOG names, if set.
 Imports System.Text
 
 Module Program
@@ -11,8 +12,10 @@ Module Program
     Function Main(ByVal args As String()) As Integer
         Dim strName As String = Path.GetFileNameWithoutExtension(Environment.GetCommandLineArgs()(0))
         Try
-            If args.Length = 6 AndAlso args(0) = "-p" AndAlso args(1) = "-f" AndAlso (args(4) = "-s" OrElse args(4) = "-st") Then
-                File.WriteAllLines(args(5), File.ReadAllLines(args(3)).Select(Function(l) l.TrimEnd(","c) & ","), Encoding.Unicode)
+            Dim strLog As String = Environment.GetEnvironmentVariable("STANDIN_LOG")
+            If Not String.IsNullOrEmpty(strLog) Then File.AppendAllText(strLog, strName & " " & String.Join(" ", args) & Environment.NewLine)
+            If args.Length = 5 AndAlso args(0) = "-p" AndAlso args(1) = "-f" AndAlso (args(3) = "-s" OrElse args(3) = "-st") Then
+                File.WriteAllLines(args(4), File.ReadAllLines(args(2)).Select(Function(l) l.TrimEnd(","c) & ","), Encoding.Unicode)
             ElseIf args.Length = 3 AndAlso LCase(args(0)) = "/e" Then
                 File.WriteAllLines(args(2), File.ReadAllLines(args(1)))
             Else
