@@ -161,4 +161,21 @@ Public Class ReportTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ATicketShareFolderWithNoMappedDriveWarnsUntilToldNotTo()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.FreshForm()
+                   Dim unc As String = "\\fileserver.example\ftpsite\ftp-inprogress\Active Tickets\CAS-123456"
+                   Dim messages = Ui.Answering(DialogResult.No, Sub() Ui.CallPrivate(f, "CollectInfo", unc, True))
+                   Assert.Contains("You don't seem to have a drive mapped", String.Join(" ", messages))
+                   Assert.Contains("That's not a directory!", String.Join(" ", messages))
+                   Ui.Settings.Reload()
+                   Assert.False(Ui.Settings.DriveMapWarning)
+
+                   messages = Ui.Answering(DialogResult.No, Sub() Ui.CallPrivate(f, "CollectInfo", unc, True))
+                   Assert.DoesNotContain("drive mapped", String.Join(" ", messages))
+                   Assert.Equal("Select source DTInfo folder", f.txtSourcePath.Text)
+               End Sub)
+    End Sub
+
 End Class
