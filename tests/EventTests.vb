@@ -180,6 +180,20 @@ Public Class EventTests
     End Sub
 
     <Fact>
+    Public Sub CopySelectionPutsTheSelectedRowOnTheClipboard()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.FreshForm()
+                   Assert.True(Load(f, EventFolder(), True))
+                   ClickTab(f, f.tabSourceSys)
+                   f.dgvSourceSys.ClearSelection()
+                   f.dgvSourceSys.Rows(1).Selected = True
+                   Clipboard.Clear()
+                   Ui.CallPrivate(f, "CopySelectionToClipboardToolStripMenuItem_Click", f, EventArgs.Empty)
+                   Assert.Contains("16384" & vbTab & "repdrv" & vbTab & "SRV1" & vbTab & "Replication stopped", Clipboard.GetText())
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AllEventsWithinADayComeFromTheWholeLogAroundTheSelectedOne()
         Ui.Run(Sub()
                    Dim f As frmMain = Ui.FreshForm()
