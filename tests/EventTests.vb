@@ -3,7 +3,12 @@ Imports WindowsApplication1
 
 Public Class EventTests
 
-    Private Shared ReadOnly Now As DateTime = New DateTime(DateTime.UtcNow.Ticks - DateTime.UtcNow.Ticks Mod TimeSpan.TicksPerSecond, DateTimeKind.Utc)
+    ' Whole seconds, as the grid shows them.
+    Private Shared ReadOnly Now As DateTime = WholeSeconds(DateTime.UtcNow)
+
+    Private Shared Function WholeSeconds(ByVal t As DateTime) As DateTime
+        Return New DateTime(t.Ticks - t.Ticks Mod TimeSpan.TicksPerSecond, DateTimeKind.Utc)
+    End Function
 
     Private Shared Function Ev(ByVal source As String, ByVal id As Integer, ByVal level As Integer, ByVal utc As DateTime, ParamArray data() As String) As EvtxEvent
         Return New EvtxEvent With {.Provider = source, .EventId = id, .Level = level, .TimeUtc = utc, .Data = data}

@@ -13,7 +13,7 @@ Module Program
         Dim strName As String = Path.GetFileNameWithoutExtension(Environment.GetCommandLineArgs()(0))
         Try
             Dim strLog As String = Environment.GetEnvironmentVariable("STANDIN_LOG")
-            If Not String.IsNullOrEmpty(strLog) Then File.AppendAllText(strLog, strName & " " & String.Join(" ", args) & Environment.NewLine)
+            If Not String.IsNullOrEmpty(strLog) Then Note(strLog, strName & " " & String.Join(" ", args))
             If args.Length = 5 AndAlso args(0) = "-p" AndAlso args(1) = "-f" AndAlso (args(3) = "-s" OrElse args(3) = "-st") Then
                 File.WriteAllLines(args(4), File.ReadAllLines(args(2)).Select(Function(l) l.TrimEnd(","c) & ","), Encoding.Unicode)
             ElseIf args.Length = 3 AndAlso LCase(args(0)) = "/e" Then
@@ -27,5 +27,20 @@ Module Program
             Return 1
         End Try
     End Function
+
+    ' Two stand-ins started together may note at once: whoever creates the lock file writes, the
+    ' other waits its turn.
+    Private Sub Note(ByVal strLog As String, ByVal strLine As String)
+        For intTry As Integer = 1 To 100
+            Try
+                Using lck As New FileStream(strLog & ".lock", FileMode.CreateNew, FileAccess.Write, FileShare.None, 1, FileOptions.DeleteOnClose)
+                    File.AppendAllText(strLog, strLine & Environment.NewLine)
+                End Using
+                Return
+            Catch ex As IOException
+                Threading.Thread.Sleep(50)
+            End Try
+        Next
+    End Sub
 
 End Module
