@@ -12,6 +12,7 @@ Friend Module Ui
     Private objThread As Thread
     Private objControl As Control
     Private ReadOnly objReady As New ManualResetEventSlim()
+    Private bolStuck As Boolean
 
     Public Sub Run(ByVal body As Action)
         If objThread Is Nothing Then
@@ -32,14 +33,21 @@ Friend Module Ui
             objThread.Start()
             objReady.Wait()
         End If
+        If bolStuck Then Throw New TimeoutException("The UI thread is still busy with an earlier test.")
         Dim err As Exception = Nothing
-        objControl.Invoke(New MethodInvoker(Sub()
-                                                Try
-                                                    body()
-                                                Catch ex As Exception
-                                                    err = ex
-                                                End Try
-                                            End Sub))
+        Dim ar As IAsyncResult = objControl.BeginInvoke(New MethodInvoker(Sub()
+                                                                               Try
+                                                                                   body()
+                                                                               Catch ex As Exception
+                                                                                   err = ex
+                                                                               End Try
+                                                                           End Sub))
+        ' A test that never returns fails, rather than holding up the whole run.
+        If Not ar.AsyncWaitHandle.WaitOne(TimeSpan.FromMinutes(3)) Then
+            bolStuck = True
+            Throw New TimeoutException("The test did not finish within 3 minutes.")
+        End If
+        objControl.EndInvoke(ar)
         If err IsNot Nothing Then ExceptionDispatchInfo.Capture(err).Throw()
     End Sub
 
