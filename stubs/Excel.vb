@@ -36,12 +36,6 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class Workbooks
         Friend ReadOnly Opened As New List(Of Workbook)
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Opened.Count
-            End Get
-        End Property
-
         Public Function Open(ByVal Filename As String) As Workbook
             Dim wb As New Workbook(Me, Filename)
             Opened.Add(wb)
@@ -68,12 +62,6 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Name As String
             Get
                 Return Path.GetFileName(strFullName)
-            End Get
-        End Property
-
-        Public ReadOnly Property FullName As String
-            Get
-                Return strFullName
             End Get
         End Property
 

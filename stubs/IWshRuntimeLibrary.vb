@@ -6,7 +6,6 @@ Imports System.Text
 Namespace IWshRuntimeLibrary
 
     Public Interface IWshShortcut
-        ReadOnly Property FullName As String
         Property TargetPath As String
         Property WindowStyle As Integer
         Property Description As String
@@ -29,11 +28,6 @@ Namespace IWshRuntimeLibrary
             strFullName = fullName
         End Sub
 
-        Public ReadOnly Property FullName As String Implements IWshShortcut.FullName
-            Get
-                Return strFullName
-            End Get
-        End Property
         Public Property TargetPath As String = "" Implements IWshShortcut.TargetPath
         Public Property WindowStyle As Integer = 1 Implements IWshShortcut.WindowStyle
         Public Property Description As String = "" Implements IWshShortcut.Description

@@ -92,13 +92,7 @@ Namespace MSUtil
         End Sub
 
         Public Function getValue(ByVal index As Object) As Object Implements ILogRecord.getValue
-            Dim i As Integer
-            If TypeOf index Is String Then
-                i = objQuery.Columns.FindIndex(Function(c) String.Equals(c.Key, CStr(index), StringComparison.OrdinalIgnoreCase))
-            Else
-                i = CInt(index)
-            End If
-            Return EventQuery.FieldValue(objRecord, objQuery.Columns(i).Value)
+            Return EventQuery.FieldValue(objRecord, objQuery.Columns(CInt(index)).Value)
         End Function
     End Class
 
