@@ -183,7 +183,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub miTargetClusRptReformatted_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetClusRptReformatted.Click
-        RunFile("~clusterreport.txt", False)
+        RunFile("~ClusterReport.txt", False)
     End Sub
 
     Private Sub miTargetClusRptOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetClusRptOriginal.Click
@@ -215,7 +215,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub miSourceClusRptReformatted_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miSourceClusRptReformatted.Click
-        RunFile("~clusterreport.txt", True)
+        RunFile("~ClusterReport.txt", True)
     End Sub
 
     Private Sub miSourceClusRptOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miSourceClusRptOriginal.Click
@@ -388,11 +388,11 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub miSourceGUIDsReplaced_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miSourceGUIDsReplaced.Click
-        RunFile("~cluster.log", True)
+        RunFile("~Cluster.log", True)
     End Sub
 
     Private Sub miTargetGUIDsReplaced_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetGUIDsReplaced.Click
-        RunFile("~cluster.log", False)
+        RunFile("~Cluster.log", False)
     End Sub
 
     Private Sub miTargetOriginalClusterLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetOriginalClusterLog.Click
@@ -458,7 +458,7 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Gathers *.evt files from the top level of both folders, source first, skipping a folder that
+    ''' Gathers *.evt* files from the top level of both folders, source first, skipping a folder that
     ''' does not exist. All of them go into one command line. Example: two files give /openfile
     ''' "C:\s\App.evt" "C:\t\Sys.evt". With none, the viewer starts with "/openfile" alone.
     ''' </summary>
@@ -472,14 +472,14 @@ Partial Public Class frmMain
 
         If My.Computer.FileSystem.DirectoryExists(strSourceLocation) Then
             For Each filename In My.Computer.FileSystem.GetFiles(strSourceLocation, _
-          FileIO.SearchOption.SearchTopLevelOnly, "*.evt")
+          FileIO.SearchOption.SearchTopLevelOnly, "*.evt*")
                 arraystrEventLogs.Add(filename)
             Next
         End If
 
         If My.Computer.FileSystem.DirectoryExists(strTargetLocation) Then
             For Each filename In My.Computer.FileSystem.GetFiles(strTargetLocation, _
-          FileIO.SearchOption.SearchTopLevelOnly, "*.evt")
+          FileIO.SearchOption.SearchTopLevelOnly, "*.evt*")
                 arraystrEventLogs.Add(filename)
             Next
         End If

@@ -260,6 +260,20 @@ Public Class EventTests
     End Sub
 
     <Fact>
+    Public Sub AReportPageLinkOpensThePageWindowOnTheSidesPage()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.FreshForm()
+                   Dim dir As String = Ui.SampleCopy()
+                   Assert.True(Load(f, dir, True))
+                   Navigate(f.wbSourceInfo, "about:AnalystHVJobs.html")
+                   Dim w As BrowserWindow = OpenForm(Of BrowserWindow)()
+                   Assert.Equal("Hyper-V Job(s)", w.Text)
+                   Assert.Equal(Path.Combine(dir, "AnalystHVJobs.html"), w.WebBrowser1.Url.LocalPath)
+                   w.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AdjustingTimestampsMovesEventTimesToTheServersZone()
         Ui.Run(Sub()
                    Dim f As frmMain = Ui.FreshForm()

@@ -23,6 +23,20 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub ASavedSettingIsReloadedAndAnUntouchedOneKeepsItsDefault()
+        Ui.Run(Sub()
+                   ' From no saved file, as on a first start: every value is then a default.
+                   File.Delete(Configuration.ConfigurationManager.OpenExeConfiguration(Configuration.ConfigurationUserLevel.PerUserRoamingAndLocal).FilePath)
+                   Ui.Settings.Reload()
+                   Ui.Settings.ExtractDir = "/tmp/cases"
+                   Ui.Settings.Save()
+                   Ui.Settings.Reload()
+                   Assert.Equal("/tmp/cases", Ui.Settings.ExtractDir)
+                   Assert.Equal("3", Ui.Settings.MonthsOfEventsToCollect)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SourceSwitchOnTheCommandLineLoadsTheFolder()
         Dim strDir As String = Ui.SampleCopy()
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "WindowsApplication1.exe")

@@ -143,9 +143,11 @@ Public Class ToolTests
                    Assert.Equal(expected, File.ReadAllLines(log).Single())
                    Assert.True(f.miSourceOpenEventLogsInELE.Enabled)
 
+                   File.WriteAllText(Path.Combine(dir, "Application.evtx"), "new event log")
                    Ui.CallPrivate(f, "miSourceOpenEventLogsInELE_Click", f, EventArgs.Empty)
                    Assert.True(Ui.WaitFor(Function() File.ReadAllLines(log).Length = 2))
-                   Assert.Equal("notepad /openfile " & String.Join(" ", Directory.GetFiles(dir, "*.evt")), File.ReadAllLines(log)(1))
+                   Assert.Equal("notepad /openfile " & String.Join(" ", Directory.GetFiles(dir, "*.evt*")), File.ReadAllLines(log)(1))
+                   Assert.Contains("Application.evtx", File.ReadAllLines(log)(1))
                    Environment.SetEnvironmentVariable("STANDIN_LOG", Nothing)
                End Sub)
     End Sub

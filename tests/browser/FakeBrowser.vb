@@ -8,7 +8,8 @@ Namespace Mono.WebKit
 
     ''' <summary>
     ''' A browser host for the tests: Mono's WebBrowser loads it when MONO_BROWSER_ENGINE is webkit.
-    ''' It renders nothing; the document's HTML is kept, so DocumentText reads back what was set.
+    ''' It renders nothing; the document's HTML and the address navigated to are kept, so DocumentText
+    ''' and Url read back what was set.
     ''' </summary>
     <HostProxy()>
     Public Class WebBrowser
@@ -52,6 +53,8 @@ Namespace Mono.WebKit
                 state(name.Substring(4)) = m.GetArg(m.ArgCount - 1)
             ElseIf name.StartsWith("get_") AndAlso state.ContainsKey(name.Substring(4)) Then
                 result = state(name.Substring(4))
+            ElseIf name = "Go" Then
+                state("Url") = m.GetArg(0)
             ElseIf name = "Load" Then
                 result = True
             ElseIf mi.ReturnType.IsInterface Then
