@@ -322,10 +322,13 @@ Partial Friend Class ServerInfo
         dtExistingReport.Columns.Add("Report")
         dtExistingReport.Columns.Add("Version")
 
+        ' A report that can't be read is shown as an error and the folder is mined again.
         Try
             dtExistingReport.ReadXml(DTInfoPath & "\AnalystReport.xml")
         Catch ex As Exception
             MsgBox(ex.Message)
+            frmMain.Reparse(IsSource)
+            Exit Sub
         End Try
 
 
@@ -370,9 +373,9 @@ Partial Friend Class ServerInfo
             strFileNameOnly = My.Computer.FileSystem.GetName(objDmpFile)
             ' InStr gives the 1-based start of "DoubleTake", so this keeps what follows those 10
             ' letters minus one more separator character. For example, "DoubleTake_abc.dmp" (18
-            ' chars, found at 1) keeps Right(18-1-10 = 7) = "abc.dmp". If "DoubleTake" is absent,
-            ' InStr is 0 and only the first 10 characters are dropped.
-            strTemp = "..." & Right(strFileNameOnly, Len(strFileNameOnly) - InStr(strFileNameOnly, "DoubleTake") - 10)
+            ' chars, found at 1) keeps Mid(1+11) = "abc.dmp". If "DoubleTake" is absent, InStr is
+            ' 0 and only the first 10 characters are dropped; a shorter name keeps nothing.
+            strTemp = "..." & Mid(strFileNameOnly, InStr(strFileNameOnly, "DoubleTake") + 11)
             strTemp = strTemp & " (" & BytesToX(My.Computer.FileSystem.GetFileInfo(objDmpFile).Length) & ")"
             strTemp = "<li><nobr><a title='Click to open the Double-Take log file at this point in time'" & _
                 "href='" & System.Net.WebUtility.HtmlEncode(strFileNameOnly) & "'>" & System.Net.WebUtility.HtmlEncode(strTemp) & "</a></nobr></li>"

@@ -249,9 +249,9 @@ Partial Friend Class ServerInfo
                     If GetDtParam(strLine) <> """""" Then
                         strTemp = GetDtParam(strLine)
                         ' Continuation lines of the multi-string value are gathered until the next
-                        ' line containing "REG_". That line has already been consumed, so the name
-                        ' checks above never see it.
-                        Do
+                        ' line containing "REG_" or the end of the file. That line has already been
+                        ' consumed, so the name checks above never see it.
+                        Do Until objReader.EndOfStream
                             strLine = Trim(objReader.ReadLine)
                             If InStr(strLine, "REG_") Then Exit Do
                             strTemp = strTemp & "; " & strLine
@@ -266,10 +266,10 @@ Partial Friend Class ServerInfo
             'GET OFFLINE SYNC AREA FILE SIZE (IF .XFP IS FOUND)
             If InStr(LCase(strLine), ".xfp") And LargeXfpFile = "" Then
                 ' Example: "big.xfp 1000500 bytes" gives "1000500", which is above 999000 and so
-                ' is flagged. Only the first large file is reported.
+                ' is flagged. Only the first large file is reported; a line with no size counts as 0.
                 strLine = Trim(Microsoft.VisualBasic.Right(strLine, Len(strLine) - InStr(strLine, " ")))                                                 'TRIM FROM LEFT TO THE FIRST SPACE
                 strLine = Trim(Microsoft.VisualBasic.Left(strLine, InStr(strLine, " ")))                                                                 'GET .XFP FILE SIZE 
-                If strLine > 999000 Then LargeXfpFile = "<li><a title='An .xfp with a size > 999K was detected.  If it grows to 1 MB, it will cause doubletake.exe to crash (see KB 1773).'><b><font color=red>Large .xfp file detected</font></b></a></li>"
+                If Val(strLine) > 999000 Then LargeXfpFile = "<li><a title='An .xfp with a size > 999K was detected.  If it grows to 1 MB, it will cause doubletake.exe to crash (see KB 1773).'><b><font color=red>Large .xfp file detected</font></b></a></li>"
             End If
 
         Loop
@@ -298,6 +298,7 @@ Partial Friend Class ServerInfo
         Else
             DTParameters &= "Parameter checking is only available for versions 4.5, 5.0, 5.1, and 5.2."
             DTParameters &= "</li></ul></li><br>"
+            objFileStreamReader.Close()
             Exit Sub
         End If
         'LOOP TILL WE FIND THE "FULL" LIST OF PARAMETERS
@@ -323,10 +324,11 @@ Partial Friend Class ServerInfo
             ' ";".
             If Len(Trim(strSearch)) > 15 Then
                 If InStr(strSearch, "REG_MULTI_SZ") Then 'THIS ISN'T THE LAST LINE
-                    Do
+                    Do Until objFileStreamReader.EndOfStream
                         strLine2 = Trim(objFileStreamReader.ReadLine)
                         If InStr(strLine2, "REG_") Then Exit Do
                         strSearch = strSearch & ";" & strLine2
+                        strLine2 = ""
                     Loop
                 End If
                 ' The name keeps its trailing space, so "AutoRemirror " matches only that exact
@@ -341,7 +343,8 @@ Partial Friend Class ServerInfo
                 Next
 
             End If
-            If objFileStreamReader.EndOfStream = True Then
+            ' A look-ahead line read at the end of the file is still compared on one more pass.
+            If objFileStreamReader.EndOfStream = True And strLine2 = "" Then
                 objFileStreamReader.Close()
                 Exit Do
             End If

@@ -288,7 +288,7 @@ Partial Friend Class ServerInfo
             ' DWORD values are stored as hex text without a prefix, so "&h" is added before
             ' converting. For example "ClientNetPort REG_DWORD  44c" gives 1100, and "3e8" gives
             ' 1000. The result is numeric text, so the SZ test below cannot match it again.
-            strText = CSng("&h" + strText)
+            strText = CLng("&h" + strText)
         End If
         If InStr(strText, "REG_SZ") > 0 Or InStr(strText, "REG_MULTI_SZ") Then
             strText = Trim(strText)
@@ -338,9 +338,8 @@ Partial Friend Class ServerInfo
         frmMain.Refresh()
         Dim appStreamReader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(file)
         TestCons = Trim(appStreamReader.ReadToEnd())
-        ' Drops the first character left after Trim. An empty file makes the length argument -1,
-        ' and Right throws.
-        TestCons = Right(TestCons, Len(TestCons) - 1)
+        ' Drops the first character left after Trim. An empty file leaves the text empty.
+        TestCons = Mid(TestCons, 2)
         ' The text is encoded before the <br> tags are added, so the tags stay as markup while the
         ' file text shows literally.
         TestCons = System.Net.WebUtility.HtmlEncode(CStr(TestCons))
@@ -361,8 +360,8 @@ Partial Friend Class ServerInfo
             Dim appStreamReader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(file)
             FilterInfo = Trim(appStreamReader.ReadToEnd())
             ' Drops the first two characters after Trim. A file whose trimmed text is shorter than
-            ' two characters makes Right get a negative length and throw.
-            FilterInfo = Right(FilterInfo, Len(FilterInfo) - 2)
+            ' two characters leaves the text empty.
+            FilterInfo = Mid(FilterInfo, 3)
             ' Angle brackets are removed rather than encoded, so the text cannot open tags inside
             ' the pre block. Other characters such as "&" pass through unescaped.
             FilterInfo = Replace(Replace(FilterInfo, ">", ""), "<", "")
@@ -380,8 +379,8 @@ Partial Friend Class ServerInfo
         frmMain.Refresh()
         Dim appStreamReader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(file)
         IPConfig = Trim(appStreamReader.ReadToEnd())
-        ' Drops the first character after Trim. An empty file makes Right get -1 and throw.
-        IPConfig = Right(IPConfig, Len(IPConfig) - 1)
+        ' Drops the first character after Trim. An empty file leaves the text empty.
+        IPConfig = Mid(IPConfig, 2)
         IPConfig = System.Net.WebUtility.HtmlEncode(CStr(IPConfig))
         ' CRLF pairs must be replaced before the CR-CR pass below. Otherwise a CR from a CRLF
         ' could pair with a neighbouring CR and produce an extra break.

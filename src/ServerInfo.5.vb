@@ -203,6 +203,7 @@ Partial Class ServerInfo
             ' Each line is prefixed with a newline, so the output starts with an empty line.
             output &= vbNewLine & newline
         Loop
+        ClusterReader.Close()
         System.IO.File.AppendAllText(DTInfoPath & "\~ClusterReport.txt", output)
 
     End Sub
@@ -265,7 +266,9 @@ Partial Class ServerInfo
         Try
             My.Computer.FileSystem.RenameFile(file, name & ".old")
         Catch ex As Exception
+            ' The original stays in place, so the fixed copy is not renamed onto it.
             MsgBox(ex.Message)
+            Exit Sub
         End Try
         My.Computer.FileSystem.RenameFile(file & ".new", name)
     End Sub
@@ -278,12 +281,12 @@ Partial Class ServerInfo
     Public Sub MineSoftwareHive(ByVal file As String)
         frmMain.StatusStripLabel.Text = "Mining LocalMachine_Software..."
         frmMain.Refresh()
-        Dim rdr As StreamReader = My.Computer.FileSystem.OpenTextFileReader(file)
-        GetDotNetVersions(rdr)
-        GetVirtualTargets(rdr)
-        GetDCRetryList(rdr)
-        GetFailoverMonitors(rdr)
-        rdr.Close()
+        Using rdr As StreamReader = My.Computer.FileSystem.OpenTextFileReader(file)
+            GetDotNetVersions(rdr)
+            GetVirtualTargets(rdr)
+            GetDCRetryList(rdr)
+            GetFailoverMonitors(rdr)
+        End Using
     End Sub
 
     Public Sub GetDCRetryList(ByVal rdr As StreamReader)
@@ -291,9 +294,9 @@ Partial Class ServerInfo
         Dim RetryList As New ArrayList
         Do While True
             str = rdr.ReadLine
-            ' Stops at the first line of another Software key outside strNsiHive, or at its
-            ' Failover subkey. Lines read up to here are consumed.
-            If (InStr(str, "HKEY_LOCAL_MACHINE\Software\") <> 0 And _
+            ' Stops at the end of the file, at the first line of another Software key outside
+            ' strNsiHive, or at its Failover subkey. Lines read up to here are consumed.
+            If str Is Nothing Or (InStr(str, "HKEY_LOCAL_MACHINE\Software\") <> 0 And _
                 InStr(str, strNsiHive) = 0) Or _
                 InStr(str, strNsiHive & "\Failover") <> 0 Then
                 ' With no entries found, DCRetryList keeps its earlier value.

@@ -51,7 +51,7 @@ Partial Class ServerInfo
                     Continue Do
                 End If
                 ' "<isffo>" is a placeholder that the FailoverType check swaps for " (Full Server)
-                ' ". Otherwise it stays in the page as an unknown tag.
+                ' ". Otherwise it is removed when the table closes.
                 strHTML = strHTML & "<table><tr><td align=center colspan=2 style='background-color: gray; font-size: 12pt; color: white'><b>Failover Monitor for " & currLine & "<isffo><b></td></tr>"
                 sourceIPProcessed = False
                 strShading = ""
@@ -69,6 +69,12 @@ Partial Class ServerInfo
                         lookAhead = ""
                     End If
 
+                    ' A blank line or the end of the file also ends the key's values.
+                    If currLine = "" Then
+                        strHTML = Replace(strHTML, "<isffo>", "") & "</table> <p>"
+                        Exit Do
+                    End If
+
                     ' Rows alternate between plain and light gray, and the first row of each table
                     ' is plain.
                     If sourceIPProcessed = True Then
@@ -80,7 +86,7 @@ Partial Class ServerInfo
                     End If
 
                     If InStr(currLine, "REG_MULTI_SZ") <> 0 Then     'we concat all the lines of a REG_MULTI_SZ row before going on
-                        Do Until (1 = 0)
+                        Do Until rdr.EndOfStream
                             lookAhead = Trim(rdr.ReadLine)
                             If InStr(lookAhead, "REG_") <> 0 Then
                                 Exit Do
@@ -109,7 +115,7 @@ Partial Class ServerInfo
                     End If
 
                     If strPrevVariable = "UseShareFile" Then
-                        strHTML = strHTML & "</table> <p>"
+                        strHTML = Replace(strHTML, "<isffo>", "") & "</table> <p>"
                         Exit Do
                     End If
 
@@ -136,8 +142,9 @@ Partial Class ServerInfo
                     DotNetVersions = DotNetVersions & "[" & Replace(strLine, "v", "", 1, -1, CompareMethod.Binary) & "] &nbsp; "
                 End If
             End If
-            ' The scan stops at this key, so .NET keys must appear before it in the export.
-            If Trim(strLine) = "HKEY_LOCAL_MACHINE\Software\Microsoft\Windows" Then
+            ' The scan stops at this key or at the end of the file, so .NET keys must appear
+            ' before it in the export.
+            If Trim(strLine) = "HKEY_LOCAL_MACHINE\Software\Microsoft\Windows" Or strLine Is Nothing Then
                 If DotNetVersions <> "" Then
                     DotNetVersions = "<li><b>.NET versions installed: </b>" & DotNetVersions & "</li>"
                 Else
@@ -161,9 +168,9 @@ Partial Class ServerInfo
 
             If Trim(currLine) = strNsiHive & "\Double-Take\CurrentVersion\Connections" Then
                 Do Until (1 = 0)
-                    ' Leaving the hive, or reaching the Failover or DCRetryList key, ends the
-                    ' Connections section.
-                    If (Not InStr(currLine, "HKEY_LOCAL_MACHINE\Software\", CompareMethod.Binary) = 0 And _
+                    ' Leaving the hive, reaching the Failover or DCRetryList key, or the end of the
+                    ' file ends the Connections section.
+                    If currLine Is Nothing Or (Not InStr(currLine, "HKEY_LOCAL_MACHINE\Software\", CompareMethod.Binary) = 0 And _
                     InStr(currLine, strNsiHive, CompareMethod.Binary) = 0) Or _
                         Trim(currLine) = strNsiHive & "\Failover" Or _
                         Trim(currLine) = strNsiHive & "\Double-Take\CurrentVersion\DCRetryList" Then
@@ -172,8 +179,8 @@ Partial Class ServerInfo
                             ' Removes the last 10 characters, which are the "<br>&nbsp;" that
                             ' follows each State line (4 + 6 characters).
                             strVirtualTargets = Microsoft.VisualBasic.Left(strVirtualTargets, Len(strVirtualTargets) - 10)
+                            strVirtualTargets = strVirtualTargets & "</ul></li><br>"
                         End If
-                        strVirtualTargets = strVirtualTargets & "</ul></li><br>"
                         Return
                     End If
 
@@ -349,6 +356,7 @@ Partial Class ServerInfo
         ' Files under 200 bytes are skipped. An existing ~Cluster.log is never added to again,
         ' because the output is appended.
         If size < 200 Or System.IO.File.Exists(DTInfoPath & "\~Cluster.log") Then
+            rdr.Close()
             Return
         End If
 
@@ -363,7 +371,7 @@ Partial Class ServerInfo
             ' at the end. Longer subkey lines are skipped.
             If Len(strLine) = 77 And InStr(strLine, "HKEY_LOCAL_MACHINE\Cluster\Resources\", CompareMethod.Binary) Then
                 strGUID = Microsoft.VisualBasic.Right(strLine, 36)
-                Do Until (1 = 0)
+                Do Until rdr.EndOfStream
                     strLine = rdr.ReadLine
                     If Microsoft.VisualBasic.Left(Trim(strLine), 4) = "Name" Then
                         ' The name and type columns are removed only when they have this exact
@@ -436,9 +444,9 @@ Partial Class ServerInfo
                     arrOfInterest.Add("")
                     arrOfInterest.Add(currLine)
                     currLine = rdr.ReadLine
-                    Do Until (1 = 0)
-                        ' The block ends at "Error Line Number:", and that line itself is not
-                        ' kept.
+                    Do Until currLine Is Nothing
+                        ' The block ends at "Error Line Number:" or the end of the file, and that
+                        ' line itself is not kept.
                         If InStr(currLine, "Error Line Number:", CompareMethod.Binary) Then
                             Exit Do
                         End If

@@ -11,9 +11,12 @@ Partial Friend Class ServerInfo
 
     Public Sub BuildContextMenu()
         Dim x As ContextMenuStrip = IIf(IsSource, frmMain.cmsSource, frmMain.cmsTarget)
-        ' Every item is disabled first, because the blocks below only ever enable items. Without
-        ' this, items from a previously loaded server would stay on.
+        ' Every item and the DTAM logs' submenu items are disabled first, because the blocks below
+        ' only ever enable items. Without this, items from a previously loaded server would stay on.
         For Each Item As ToolStripMenuItem In x.Items
+            Item.Enabled = False
+        Next
+        For Each Item As ToolStripItem In IIf(IsSource, frmMain.miSourceDTAMLogs, frmMain.miTargetDtamLogs).DropDownItems
             Item.Enabled = False
         Next
 
@@ -314,7 +317,7 @@ Partial Friend Class ServerInfo
                                 ' Ticks are 100 ns, so there are 10,000,000 per second. For
                                 ' example, 36,000,000,000 ticks shows as 60. A non-numeric value
                                 ' throws here, and the catch drops the rest of that file's
-                                ' properties.
+                                ' properties and closes its span.
                                 sTmp &= "<b>Interval In Minutes: </b>" & iterator.Current.Value / 10000000 / 60 & "<br>" & vbCrLf
                             Case "/JobBase/XmlCreateData/ConfigCdp/enabled"
                                 sTmp &= "<b>CDP Config:</b><ul>" & vbCrLf & "<li><b>Enabled: </b>" & WebUtility.HtmlEncode(iterator.Current.Value) & "</li>" & vbCrLf
@@ -340,6 +343,7 @@ Partial Friend Class ServerInfo
                 Next
                 sTmp &= "</span>" & vbCrLf
             Catch ex As Exception
+                If InStrRev(sTmp, "<SPAN") > InStrRev(sTmp, "</span>") Then sTmp &= "</span>" & vbCrLf
             End Try
         Next
         ' If no job file added anything, no page is written and the caller keeps its earlier value.

@@ -28,7 +28,8 @@ Public Class frmEventsGrid
         Dim gridView = Me.dgvEvents
 
         Try
-            evtTime = gridView.SelectedRows(0).Cells("Time").Value
+            ' The grid is read on its own thread.
+            evtTime = Me.Invoke(New Func(Of Object)(Function() gridView.SelectedRows(0).Cells("Time").Value))
         Catch ex As Exception
             MsgBox("Error getting time from the event.  This is NOT your lucky day!")
             Exit Sub
@@ -42,7 +43,8 @@ Public Class frmEventsGrid
 
     Private Sub FindInDtlogsToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FindInDtlogsToolStripMenuItem.Click
         cms.Hide()
-        bgwFindEventInDtLog.RunWorkerAsync()
+        ' While an earlier search still runs, the click is ignored.
+        If Not bgwFindEventInDtLog.IsBusy Then bgwFindEventInDtLog.RunWorkerAsync()
     End Sub
     Private Sub dgvEvents_CellContentDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvEvents.CellContentDoubleClick
         frmMain.DisplayEvents(Me.dgvEvents)
@@ -150,6 +152,7 @@ Public Class frmEventsGrid
                 recSet.moveNext()
             Catch ex As Exception
                 MsgBox("One or more events may be missing!")
+                Exit Do
             End Try
         Loop
         recSet.close()

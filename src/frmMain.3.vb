@@ -38,11 +38,9 @@ Partial Public Class frmMain
 
         Dim strFolderSelected As String = ""
 
-        ' The dialog's return value is not read; whether to load depends only on SelectedPath
-        ' below.
-        FolderBrowserDialog1.ShowDialog()
+        ' A cancelled dialog leaves the path empty, whatever folder it showed before.
+        If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then strFolderSelected = FolderBrowserDialog1.SelectedPath
 
-        strFolderSelected = FolderBrowserDialog1.SelectedPath
         ' An empty path skips CollectInfo, so nothing is loaded for that side.
         If strFolderSelected <> "" Then
             Call CollectInfo(strFolderSelected, bolIsSource)

@@ -181,7 +181,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub ReceiveMessageWrapper(ByVal msg As System.Windows.Forms.Message)
+    Private Sub ReceiveMessageWrapper(ByRef msg As System.Windows.Forms.Message)
         Try
             Dim bIsSourceMsg As Boolean
             Dim FoundAt As Integer

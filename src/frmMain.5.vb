@@ -194,7 +194,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Searches the chosen folder and all its subfolders for any file whose name contains
     ''' strFilename, and opens the first match with its associated program. When nothing matches,
-    ''' m_exists(0) throws and the Catch turns that into the "Couldn't find" message.
+    ''' or the folder doesn't exist, the Catch turns that into the "Couldn't find" message.
     ''' </summary>
     Private Sub RunFile(ByVal strFilename As String, ByVal bolIsSource As Boolean)
 
@@ -204,10 +204,10 @@ Partial Public Class frmMain
         If bolIsSource = False Then strLocation = txtTargetPath.Text
         If bolIsSource = True Then strLocation = txtSourcePath.Text
 
-        m_exists = My.Computer.FileSystem.GetFiles(strLocation, _
-            FileIO.SearchOption.SearchAllSubDirectories, "*" & strFilename & "*")
-
         Try
+            m_exists = My.Computer.FileSystem.GetFiles(strLocation, _
+                FileIO.SearchOption.SearchAllSubDirectories, "*" & strFilename & "*")
+
             System.Diagnostics.Process.Start(m_exists(0))
         Catch ex As Exception
             MsgBox("Couldn't find file """ & strFilename & """")

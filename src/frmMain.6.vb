@@ -82,11 +82,11 @@ Partial Public Class frmMain
 #End Region
 
     ''' <summary>
-    ''' RunWorkerAsync throws InvalidOperationException while an earlier search is still running.
+    ''' While an earlier search is still running, the click is ignored.
     ''' </summary>
     Private Sub FindInDtlogToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miFindEventInDtlogs.Click
         'Enables the datagrid to use multiple threads to search for the correct line in the dtlogs.  
-        bgwFindEventInDtLog.RunWorkerAsync()
+        If Not bgwFindEventInDtLog.IsBusy Then bgwFindEventInDtLog.RunWorkerAsync()
 
     End Sub
     ''' <summary>
@@ -317,8 +317,8 @@ Partial Public Class frmMain
                     System.IO.File.SetLastWriteTime(objFile, dateModifiedCached)
                     objStreamReader = My.Computer.FileSystem.OpenTextFileReader(objFile)
                     ' The rewritten file is read again from its first line, so the counter
-                    ' restarts.
-                    intLineNumber = 0
+                    ' restarts before index 0.
+                    intLineNumber = -1
                 End If
 
                 Do While Not objStreamReader.EndOfStream
@@ -336,9 +336,9 @@ Partial Public Class frmMain
                     End If
                     Try
 
-                        ' CDate parses with the current culture. Text that does not parse is
-                        ' skipped by the empty catch.
-                        datTime = CDate(strTime)
+                        ' The log's times are month-first, whatever the current culture. Text
+                        ' that does not parse is skipped by the empty catch.
+                        datTime = Date.Parse(strTime, Globalization.CultureInfo.InvariantCulture)
 
                         If datTime >= ts Then
                             OpenDtLogWithHighlightedLine(objFile, intLineNumber)
@@ -451,8 +451,8 @@ Partial Public Class frmMain
             'take each line, remove the last comma, and stick it in quotes.
             strText = Trim(objStreamReader.ReadLine)
             ' Drops the final character, which is expected to be a trailing comma. An empty line
-            ' gives a length of -1, and Strings.Left throws.
-            strText = Strings.Left(strText, Len(strText) - 1)
+            ' stays empty.
+            strText = Strings.Left(strText, Math.Max(Len(strText) - 1, 0))
             'split the line upon commas so we can put each in its appropriate quotes
             Dim arrValues As Array = strText.Split(",")
 

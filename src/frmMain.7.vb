@@ -159,9 +159,8 @@ Partial Public Class frmMain
         strSecond = Strings.Left(strFile, InStr(strFile, "_") - 1)
 
         Dim objImBackTime As Date
-        ' The string is built month-first and converted to Date under the current culture's date
-        ' rules.
-        objImBackTime = strMonth & "/" & strDay & "/" & strYear & " " & strHour & ":" & strMinute & ":" & strSecond
+        ' The Date is built from the name's fields, whatever the current culture's date rules.
+        objImBackTime = New Date(strYear, strMonth, strDay, strHour, strMinute, strSecond)
 
         FindTimestampInDtLog(objImBackTime, objStrPath)
 
@@ -387,10 +386,9 @@ Partial Public Class frmMain
         strDate = ""
         strFileExt = ".evt"
 
-        ' Checks the OS of the machine running this tool, not the collected server. Only version
-        ' strings starting with "6" pick .evtx, and a version string starting with "10" keeps
-        ' .evt.
-        If Strings.Left(My.Computer.Info.OSVersion, 1) = "6" Then strFileExt = ".evtx"
+        ' Checks the OS of the machine running this tool, not the collected server. Version 6 and
+        ' later (such as "10.0") pick .evtx.
+        If Val(My.Computer.Info.OSVersion) >= 6 Then strFileExt = ".evtx"
 
         If objEventGrid.RowCount = 0 Then Exit Sub
 

@@ -206,6 +206,8 @@ Partial Public Class frmMain
 
         smtp = New SmtpClient("mail.corp.example")
         smtp.Send(msg)
+        msg.Dispose()
+        smtp.Dispose()
 
     End Sub
 
@@ -641,6 +643,7 @@ Class EventLoader
             ' the grid keeps the Nothing DataSource set in LoadEvents.
             If eventsThread.CancellationPending Then
                 eventsThread.CancelAsync()
+                logRecordSet.close()
                 Exit Sub
             End If
 

@@ -54,27 +54,28 @@ Public Class frmOptions
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         If rbExtractionDirectory.Checked Then
-            ' The setting is assigned before the existence check, so on failure the dialog stays
-            ' open and Save is never reached.
-            My.Settings.ExtractDir = tbExtractDir.Text
+            ' The setting is assigned after the existence check, so on failure the dialog stays
+            ' open and the setting keeps its value.
             If Not System.IO.Directory.Exists(tbExtractDir.Text) Then
                 MsgBox("The directory you specified for extraction doesn't exist.  It won't work")
                 Exit Sub
             End If
+            My.Settings.ExtractDir = tbExtractDir.Text
         Else
             My.Settings.ExtractDir = ""
         End If
 
         ' Set the default EventLogExplorer path if nothing is specified
+        Dim strELEPath As String
         If Not lblELEPath.Text = "" Then
-            My.Settings.EventLogExplorerPath = lblELEPath.Text
+            strELEPath = lblELEPath.Text
         Else
-            My.Settings.EventLogExplorerPath = "C:\Program Files\Event Log Explorer\elex.exe"
+            strELEPath = "C:\Program Files\Event Log Explorer\elex.exe"
         End If
 
-        ' Specify if EventLogExplorer will be used
+        ' Specify if EventLogExplorer will be used; the path is kept only once it has passed
         If cbUseEventExplorer.Checked Then
-            If Not System.IO.File.Exists(lblELEPath.Text) Then
+            If Not System.IO.File.Exists(strELEPath) Then
                 MsgBox("The path specified to Event Log Explorer is invalid.  It won't work")
                 Exit Sub
             Else
@@ -83,6 +84,7 @@ Public Class frmOptions
         Else
             My.Settings.UseEventLogExplorer = False
         End If
+        My.Settings.EventLogExplorerPath = strELEPath
 
 
         ' Set the built-in event viewer options
@@ -125,8 +127,8 @@ Public Class frmOptions
         Else
             pbELEPathWarning.Visible = False
         End If
-        ' While the saved setting is off, the warning stays hidden even if the box is ticked here.
-        If Not My.Settings.UseEventLogExplorer Then
+        ' While the box is not ticked, the warning stays hidden.
+        If Not cbUseEventExplorer.Checked Then
             pbELEPathWarning.Visible = False
         End If
     End Sub
@@ -155,12 +157,20 @@ Public Class frmOptions
         Dim ApplicationPath As String = My.Application.Info.DirectoryPath & "\" & My.Application.Info.AssemblyName & ".exe"
         ' CreateSubKey opens the key if it already exists, so registering again overwrites the
         ' command with the current executable path.
-        Dim SourceKey As RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("Folder\shell\Open as Source (GalmeRix Analyst)\command")
-        ' The executable path and %1 are each wrapped in quotes so paths with spaces arrive as one
-        ' argument, e.g. "C:\Tools\App.exe" /source "C:\Case 1".
-        SourceKey.SetValue("", """" & ApplicationPath & """" & " /source " & """" & "%1" & """")
-        Dim TargetKey As RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("Folder\shell\Open as Target (GalmeRix Analyst)\command")
-        TargetKey.SetValue("", """" & ApplicationPath & """" & " /target " & """" & "%1" & """")
+        ' Writing under ClassesRoot needs administrator rights; without them the user is told so.
+        Try
+            Dim SourceKey As RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("Folder\shell\Open as Source (GalmeRix Analyst)\command")
+            ' The executable path and %1 are each wrapped in quotes so paths with spaces arrive as one
+            ' argument, e.g. "C:\Tools\App.exe" /source "C:\Case 1".
+            SourceKey.SetValue("", """" & ApplicationPath & """" & " /source " & """" & "%1" & """")
+            SourceKey.Close()
+            Dim TargetKey As RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("Folder\shell\Open as Target (GalmeRix Analyst)\command")
+            TargetKey.SetValue("", """" & ApplicationPath & """" & " /target " & """" & "%1" & """")
+            TargetKey.Close()
+        Catch ex As UnauthorizedAccessException
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
         MsgBox("You can now open a folder in GalmeRix Analyst by right-clicking the folder and selecting 'Open as Source' or 'Open as Target.'")
     End Sub
 End Class
