@@ -235,9 +235,21 @@ Public Class EventTests
                    ClickTab(f, f.tabSourceApp)
                    f.dgvSourceApp.ClearSelection()
                    f.dgvSourceApp.Rows(0).Selected = True
+                   ' A second click while the search still runs is ignored.
+                   Ui.CallPrivate(f, "FindInDtlogToolStripMenuItem_Click", f, EventArgs.Empty)
                    Ui.CallPrivate(f, "FindInDtlogToolStripMenuItem_Click", f, EventArgs.Empty)
                    Dim l As frmLogDisplay = OpenForm(Of frmLogDisplay)()
                    Assert.Equal(Path.Combine(dir, "SRV1_dtlog3.dtl"), l.Text)
+                   Assert.Matches("id='scrollhere'[^>]*>[0-9/: ]+Service aborted here</a>", l.wb.DocumentText)
+                   l.Close()
+
+                   ' A log written as UTF-16 is rewritten as ASCII first; the same line is marked.
+                   Dim dtl As String = Path.Combine(dir, "SRV1_dtlog3.dtl")
+                   File.WriteAllText(dtl, String.Join(vbCrLf, File.ReadAllLines(dtl)) & vbCrLf, New Text.UnicodeEncoding(False, False))
+                   File.SetLastWriteTime(dtl, DateTime.Now.AddMinutes(-5))
+                   Assert.True(Ui.WaitFor(Function() Not f.bgwFindEventInDtLog.IsBusy))
+                   Ui.CallPrivate(f, "FindInDtlogToolStripMenuItem_Click", f, EventArgs.Empty)
+                   l = OpenForm(Of frmLogDisplay)()
                    Assert.Matches("id='scrollhere'[^>]*>[0-9/: ]+Service aborted here</a>", l.wb.DocumentText)
                    l.Close()
                End Sub)
@@ -250,8 +262,12 @@ Public Class EventTests
                    Dim dir As String = Ui.SampleCopy()
                    Assert.True(Load(f, dir, True))
                    CloseAll(Of frmLogDisplay)()
+                   ' The dump's and the log's times are read alike under a day-first culture.
+                   Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                   Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
                    Navigate(f.wbSourceInfo, "about:SRV1_DoubleTake_1234_pid_2026_12_14_10_30_00_0.dmp")
                    Dim l As frmLogDisplay = OpenForm(Of frmLogDisplay)()
+                   Threading.Thread.CurrentThread.CurrentCulture = culture
                    Assert.Equal(Path.Combine(dir, "SRV1_dtlog2.dtl"), l.Text)
                    ' Lines over 50 characters are shown shortened.
                    Assert.Matches("id='scrollhere'[^>]*>12/14/2026 10:30:00  Appl</a>", l.wb.DocumentText)

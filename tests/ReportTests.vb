@@ -79,6 +79,91 @@ Public Class ReportTests
                    f.Reparse(True)
                    Assert.Equal("SRV1", f.strSourceName)
                    Assert.Equal("SRV1", ReadReport(dir)("Name"))
+
+                   ' A saved report that can't be read is shown as an error and mined again.
+                   File.WriteAllText(strXml, "not a report")
+                   Dim messages = Ui.Answering(DialogResult.OK, Sub() Ui.CallPrivate(f, "CollectInfo", dir, True))
+                   Assert.Single(messages)
+                   Assert.Equal("SRV1", f.strSourceName)
+                   Assert.Equal("SRV1", ReadReport(dir)("Name"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub APickedFolderIsLoadedAndACancelledPickLoadsNothing()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.FreshForm()
+                   f.FolderBrowserDialog1.SelectedPath = Ui.SampleCopy()
+                   Ui.Answering(DialogResult.OK, Sub() Ui.CallPrivate(f, "btnSelectSource_Click", f, EventArgs.Empty), "DialogForm")
+                   Assert.Equal("SRV1", f.strSourceName)
+                   Ui.Answering(DialogResult.Cancel, Sub() Ui.CallPrivate(f, "btnSelectTgt_Click", f, EventArgs.Empty), "DialogForm")
+                   Assert.Equal("", f.strTargetName)
+                   Assert.Equal("Select target DTInfo folder", f.txtTargetPath.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FilesThatEndEarlyOrHoldNothingLeaveTheRestOfTheReport()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.FreshForm()
+                   Dim dir As String = Ui.SampleCopy()
+                   ' A queue file listed with no size, and add-on codes as the file's last value.
+                   Dim chk As String = Path.Combine(dir, "SRV1_dtcheck.txt")
+                   File.WriteAllText(chk, File.ReadAllText(chk).Replace("  big.xfp", "  lost.xfp" & vbCrLf & "  big.xfp") &
+                                     "AddOnCodes          REG_MULTI_SZ  ""X1""" & vbCrLf & "  X2" & vbCrLf)
+                   File.WriteAllText(Path.Combine(dir, "SRV1_dtinfo_testcon.dts"), "")
+                   File.WriteAllText(Path.Combine(dir, "SRV1_ipconfig.txt"), "")
+                   File.WriteAllText(Path.Combine(dir, "x.dmp"), "dump")
+                   ' The log ends inside an error block, so no run of it is written.
+                   Dim dfo As String = Path.Combine(dir, "SRV1_dfolog.log")
+                   File.WriteAllLines(dfo, File.ReadAllLines(dfo).Take(6))
+                   Ui.CallPrivate(f, "CollectInfo", dir, True)
+
+                   Dim report As String = ReadReport(dir)("Report")
+                   Assert.Contains("<b>Add-On Codes: </b>""X1""; X2</li>", report)
+                   Assert.Contains("Large .xfp file detected", report)
+                   Assert.Contains("<a href='Server settings.htm#NetPort'>NetPort</a>: 4660", report)
+                   Assert.Contains(">dtinfo_testcon.dts</a></b>", report)
+                   Assert.Contains(">IPConfig.txt</a></b>", report)
+                   Assert.Contains("href='x.dmp'", report)
+                   Assert.Equal("", Text(dir, "SRV1_dfolog.summarized.log"))
+               End Sub)
+    End Sub
+
+    ''' <summary>Mines the sample's software hive, as edit leaves it, in a folder of its own.</summary>
+    Private Shared Function MineHive(ByVal edit As Func(Of String(), IEnumerable(Of String))) As ServerInfo
+        Dim dir As String = Ui.SampleCopy()
+        Dim hive As String = Path.Combine(dir, "SRV1_localmachine_software.txt")
+        File.WriteAllLines(hive, edit(File.ReadAllLines(hive)))
+        Dim server As New ServerInfo With {.DTInfoPath = dir, .IsSource = True}
+        server.MineSoftwareHive(hive)
+        Return server
+    End Function
+
+    <Fact>
+    Public Sub TheSoftwareHiveIsMinedUpToItsEnd()
+        Ui.Run(Sub()
+                   Ui.FreshForm()
+                   ' No Windows key follows the .NET keys.
+                   Assert.Equal("<li><b>.NET versions installed: </b>[2.0.50727] &nbsp; [4] &nbsp; </li>",
+                                MineHive(Function(l) l.Where(Function(x) Not x.EndsWith("\Microsoft\Windows"))).DotNetVersions)
+                   ' The file ends in the DCRetryList key, in the Connections key, or in a multi-string value.
+                   Assert.Equal("<li><b>DCRetryList: </b>10.0.0.9:6320</li>", MineHive(Function(l) l.Take(15)).DCRetryList)
+                   Assert.EndsWith("(Mirroring) (Disconnected)</ul></li><br>",
+                                   MineHive(Function(l) l.Take(13).Concat({"    TargetPath                REG_SZ  ""D:\Data"""})).VirtualTargets)
+                   Assert.Equal("<li><b>DCRetryList: </b>10.0.0.9:6320</li>", MineHive(Function(l) l.Take(20)).DCRetryList)
+                   ' Only the later monitor is full server; it has no UseShareFile, and a blank line ends it.
+                   Dim server As ServerInfo = MineHive(Function(l) l.Take(17).Concat({
+                       "HKEY_LOCAL_MACHINE\Software\NSI Software\Failover\Monitoring\10.0.0.7",
+                       "    FailoverType             REG_DWORD  0",
+                       "    UseShareFile             REG_DWORD  1",
+                       "HKEY_LOCAL_MACHINE\Software\NSI Software\Failover\Monitoring\10.0.0.8",
+                       "    FailoverType             REG_DWORD  1",
+                       "",
+                       "HKEY_LOCAL_MACHINE\Software\Policies"}))
+                   Dim page As String = Text(server.DTInfoPath, "AnalystMonitors.html")
+                   Assert.Contains("Failover Monitor for 10.0.0.7<b>", page)
+                   Assert.Contains("Failover Monitor for 10.0.0.8 (Full Server) <b>", page)
                End Sub)
     End Sub
 

@@ -48,7 +48,10 @@ Public Class ToolTests
                    Assert.False(f.miSourceConvertStatistics.Enabled)
                    Assert.Equal("Time,Connection,Bytes Sent,Last File Touched,", File.ReadAllLines(src, Text.Encoding.Unicode)(0))
 
+                   ' A blank line is kept as an empty row.
+                   File.AppendAllText(src, vbCrLf, Text.Encoding.Unicode)
                    Ui.CallPrivate(f, "FixcsvFilesToolStripMenuItem_Click", f, EventArgs.Empty)
+                   Assert.Equal("""""", File.ReadAllLines(src).Last())
                    For Each csv As String In {src, tgt}
                        Dim lines As String() = File.ReadAllLines(csv)
                        Assert.Equal("Time,Connection,Bytes Sent,Last File Touched,", lines(0))
@@ -81,6 +84,15 @@ Public Class ToolTests
                    Assert.Equal({"rsviewer52 /e " & Path.Combine(dir, "SRV1_dbltake.db") & " " & csv, "excel " & csv},
                                 File.ReadAllLines(log).OrderByDescending(Function(l) l.StartsWith("rsviewer")).ToArray())
                    Environment.SetEnvironmentVariable("STANDIN_LOG", Nothing)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AFileOfAFolderThatIsNotThereIsReportedNotFound()
+        Ui.Run(Sub()
+                   Dim f As frmMain = Ui.FreshForm()
+                   Dim messages = Ui.Answering(DialogResult.OK, Sub() Ui.CallPrivate(f, "miSourceOpenDTCheck_Click", f, EventArgs.Empty))
+                   Assert.Contains("Couldn't find file ""dtcheck""", Assert.Single(messages))
                End Sub)
     End Sub
 

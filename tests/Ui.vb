@@ -98,13 +98,14 @@ Friend Module Ui
     End Function
 
     ''' <summary>
-    ''' Runs body while message boxes are answered with answer as a user would; returns their texts.
+    ''' Runs body while message boxes (or the dialogs whose form type is named dialog) are answered
+    ''' with answer as a user would; returns their texts.
     ''' </summary>
-    Public Function Answering(ByVal answer As DialogResult, ByVal body As Action) As List(Of String)
+    Public Function Answering(ByVal answer As DialogResult, ByVal body As Action, Optional ByVal dialog As String = "MessageBox") As List(Of String)
         Dim texts As New List(Of String)
         Using t As New System.Windows.Forms.Timer() With {.Interval = 100}
             AddHandler t.Tick, Sub()
-                                   For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(fo) fo.GetType().Name.Contains("MessageBox")).ToList()
+                                   For Each box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(fo) fo.GetType().Name.Contains(dialog)).ToList()
                                        texts.Add(box.Text & " " & String.Join(" ", box.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic).
                                            Where(Function(fi) fi.FieldType Is GetType(String)).Select(Function(fi) fi.GetValue(box))))
                                        box.DialogResult = answer
