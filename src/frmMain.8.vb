@@ -206,8 +206,6 @@ Partial Public Class frmMain
 
         smtp = New SmtpClient("mail.corp.example")
         smtp.Send(msg)
-        msg.Dispose()
-        smtp.Dispose()
 
     End Sub
 
