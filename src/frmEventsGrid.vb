@@ -28,7 +28,7 @@ Public Class frmEventsGrid
         Dim gridView = Me.dgvEvents
 
         Try
-            ' The grid is read on its own thread.
+            ' The grid is read on the thread that owns it, not on this worker's.
             evtTime = Me.Invoke(New Func(Of Object)(Function() gridView.SelectedRows(0).Cells("Time").Value))
         Catch ex As Exception
             MsgBox("Error getting time from the event.  This is NOT your lucky day!")
