@@ -265,9 +265,13 @@ Public Class EventTests
                    ' The dump's and the log's times are read alike under a day-first culture.
                    Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
                    Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
-                   Navigate(f.wbSourceInfo, "about:SRV1_DoubleTake_1234_pid_2026_12_14_10_30_00_0.dmp")
-                   Dim l As frmLogDisplay = OpenForm(Of frmLogDisplay)()
-                   Threading.Thread.CurrentThread.CurrentCulture = culture
+                   Dim l As frmLogDisplay
+                   Try
+                       Navigate(f.wbSourceInfo, "about:SRV1_DoubleTake_1234_pid_2026_12_14_10_30_00_0.dmp")
+                       l = OpenForm(Of frmLogDisplay)()
+                   Finally
+                       Threading.Thread.CurrentThread.CurrentCulture = culture
+                   End Try
                    Assert.Equal(Path.Combine(dir, "SRV1_dtlog2.dtl"), l.Text)
                    ' Lines over 50 characters are shown shortened.
                    Assert.Matches("id='scrollhere'[^>]*>12/14/2026 10:30:00  Appl</a>", l.wb.DocumentText)
