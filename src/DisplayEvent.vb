@@ -145,7 +145,7 @@ Public Class DisplayEvent
 
     End Sub
 
-    Private Sub btnPrev_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrev.Click
+    Private Sub btnPrev_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrev.Click
         'go the previous event in the grid (up the list goes UP through time.  As items are added they are added to the TOP
         GetNextOrPreviousEvent(False)
     End Sub

@@ -84,7 +84,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' While an earlier search is still running, the click is ignored.
     ''' </summary>
-    Private Sub FindInDtlogToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miFindEventInDtlogs.Click
+    Private Sub miFindEventInDtlogs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miFindEventInDtlogs.Click
         'Enables the datagrid to use multiple threads to search for the correct line in the dtlogs.  
         If Not bgwFindEventInDtLog.IsBusy Then bgwFindEventInDtLog.RunWorkerAsync()
 
@@ -398,7 +398,7 @@ Partial Public Class frmMain
         miOpenEventsInNewWindow.Enabled = False
     End Sub
 
-    Private Sub FixcsvFilesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miSourceFixcsvFiles.Click
+    Private Sub miSourceFixcsvFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miSourceFixcsvFiles.Click
         ' Every file is converted on the UI thread, which stays blocked until the last one is
         ' done.
         Me.Cursor = Cursors.WaitCursor

@@ -173,7 +173,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetPreenedDfoLog.Click
+    Private Sub miTargetPreenedDfoLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetPreenedDfoLog.Click
 
         RunFile("dfolog.summarized.log", False)
 
@@ -194,7 +194,7 @@ Partial Public Class frmMain
         SplitContainer2.SplitterDistance = SplitContainer2.Width / 2
     End Sub
 
-    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMaximizeReportPanes.Click
+    Private Sub btnMaximizeReportPanes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMaximizeReportPanes.Click
         SplitContainer1.SplitterDistance = SplitContainer1.Height
     End Sub
 
@@ -226,7 +226,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub CopySelectionToClipboardToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miCopySelectionToClipboard.Click
+    Private Sub miCopySelectionToClipboard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miCopySelectionToClipboard.Click
 
         Dim objEventGrid As DataGridView = Me.GetActiveEventGrid(Nothing)
 
@@ -253,7 +253,7 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    Private Sub ToolStripButton2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
+    Private Sub ToolStripButton2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton2.Click
         ' The help PDF must sit in the application folder.
         System.Diagnostics.Process.Start(My.Application.Info.DirectoryPath & "\DTInfo Analyst.pdf")
     End Sub
@@ -284,7 +284,7 @@ Partial Public Class frmMain
 
         Clipboard.SetDataObject(istm.text)
     End Sub
-    Private Sub CopySelectionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miSourceCopySelection.Click
+    Private Sub miSourceCopySelection_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miSourceCopySelection.Click
         CopyFromBrowser(wbSourceInfo)
         miSourceCopySelection.Enabled = False
     End Sub

@@ -249,9 +249,9 @@ Partial Public Class frmMain
     End Sub
 
     ''' <summary>
-    ''' Handles btnOptions despite its name, and opens frmOptions without blocking the main form.
+    ''' Opens frmOptions without blocking the main form.
     ''' </summary>
-    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOptions.Click
+    Private Sub btnOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOptions.Click
 
         frmOptions.Show()
 
@@ -260,7 +260,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Clears the status and disables the button right after requesting cancellation.
     ''' </summary>
-    Private Sub btnSourceAppEventsCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSourceAppCancel.Click
+    Private Sub btnSourceAppCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSourceAppCancel.Click
         EventLoader.CancelThread(bwSourceApp)
         lblSourceAppStatus.Text = ""
         btnSourceAppCancel.Enabled = False
@@ -284,10 +284,7 @@ Partial Public Class frmMain
         btnTargetSysCancel.Enabled = False
     End Sub
 
-    ''' <summary>
-    ''' Handles the target menu item.
-    ''' </summary>
-    Private Sub miLatestLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetLatestLog.Click
+    Private Sub miTargetLatestLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetLatestLog.Click
         OpenLatestDTLog(False)
     End Sub
 
@@ -376,14 +373,11 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Opens the target folder in the shell; the bare path stays one argument even with spaces.
     ''' </summary>
-    Private Sub OpenDirectoryToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetOpenDirectory.Click
+    Private Sub miTargetOpenDirectory_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetOpenDirectory.Click
         System.Diagnostics.Process.Start(txtTargetPath.Text)
     End Sub
 
-    ''' <summary>
-    ''' Handles the source menu item.
-    ''' </summary>
-    Private Sub miClusterLogOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miSourceClusterLogOriginal.Click
+    Private Sub miSourceClusterLogOriginal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miSourceClusterLogOriginal.Click
         RunFile("_cluster.log", True)
     End Sub
 
@@ -427,10 +421,7 @@ Partial Public Class frmMain
         RunFile("dtam.verbose.log", False)
     End Sub
 
-    ''' <summary>
-    ''' Handles the target menu item.
-    ''' </summary>
-    Private Sub miDtamVerbosePrevLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetDtamVerbosePrevLog.Click
+    Private Sub miTargetDtamVerbosePrevLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetDtamVerbosePrevLog.Click
         RunFile("dtam.verbose.prev.log", False)
     End Sub
 
@@ -447,7 +438,7 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Handles ToolStripButton1 and closes the main form.
     ''' </summary>
-    Private Sub ToolStripButton1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
+    Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
         Me.Close()
     End Sub
 

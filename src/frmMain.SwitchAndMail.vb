@@ -311,7 +311,7 @@ Partial Public Class frmMain
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub cmsTargetDeleteFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetDeleteFiles.Click
+    Private Sub miTargetDeleteFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles miTargetDeleteFiles.Click
         Dim dial As Integer
         Dim temp
         dial = MsgBox("This will delete the (extracted) files of this DTInfo.  Are you sure you want to delete them?", MsgBoxStyle.YesNo, "Confirm File Delete")

@@ -161,8 +161,8 @@ Public Class EventTests
                    Assert.Equal(0, d.RowIndex)
                    Assert.Contains("<b>Event ID: </b>4006<br><b>Type: </b>Error<br>", d.wbDisplayEvent.DocumentText)
                    Assert.Contains("<b>Strings: </b>Service aborted|code 5<br>", d.wbDisplayEvent.DocumentText)
-                   Ui.CallPrivate(d, "btnPrev_Click_1", d, EventArgs.Empty)
-                   Ui.CallPrivate(d, "btnPrev_Click_1", d, EventArgs.Empty)
+                   Ui.CallPrivate(d, "btnPrev_Click", d, EventArgs.Empty)
+                   Ui.CallPrivate(d, "btnPrev_Click", d, EventArgs.Empty)
                    Assert.Equal(2, d.RowIndex)
                    Assert.Contains("<b>Type: </b>Information<br>", d.wbDisplayEvent.DocumentText)
                    d.Close()
@@ -193,7 +193,7 @@ Public Class EventTests
                    f.dgvSourceSys.ClearSelection()
                    f.dgvSourceSys.Rows(1).Selected = True
                    Clipboard.Clear()
-                   Ui.CallPrivate(f, "CopySelectionToClipboardToolStripMenuItem_Click", f, EventArgs.Empty)
+                   Ui.CallPrivate(f, "miCopySelectionToClipboard_Click", f, EventArgs.Empty)
                    Assert.Contains("16384" & vbTab & "repdrv" & vbTab & "SRV1" & vbTab & "Replication stopped", Clipboard.GetText())
                End Sub)
     End Sub
@@ -236,8 +236,8 @@ Public Class EventTests
                    f.dgvSourceApp.ClearSelection()
                    f.dgvSourceApp.Rows(0).Selected = True
                    ' A second click while the search still runs is ignored.
-                   Ui.CallPrivate(f, "FindInDtlogToolStripMenuItem_Click", f, EventArgs.Empty)
-                   Ui.CallPrivate(f, "FindInDtlogToolStripMenuItem_Click", f, EventArgs.Empty)
+                   Ui.CallPrivate(f, "miFindEventInDtlogs_Click", f, EventArgs.Empty)
+                   Ui.CallPrivate(f, "miFindEventInDtlogs_Click", f, EventArgs.Empty)
                    Dim l As frmLogDisplay = OpenForm(Of frmLogDisplay)()
                    Assert.Equal(Path.Combine(dir, "SRV1_dtlog3.dtl"), l.Text)
                    Assert.Matches("id='scrollhere'[^>]*>[0-9/: ]+Service aborted here</a>", l.wb.DocumentText)
@@ -248,7 +248,7 @@ Public Class EventTests
                    File.WriteAllText(dtl, String.Join(vbCrLf, File.ReadAllLines(dtl)) & vbCrLf, New Text.UnicodeEncoding(False, False))
                    File.SetLastWriteTime(dtl, DateTime.Now.AddMinutes(-5))
                    Assert.True(Ui.WaitFor(Function() Not f.bgwFindEventInDtLog.IsBusy))
-                   Ui.CallPrivate(f, "FindInDtlogToolStripMenuItem_Click", f, EventArgs.Empty)
+                   Ui.CallPrivate(f, "miFindEventInDtlogs_Click", f, EventArgs.Empty)
                    l = OpenForm(Of frmLogDisplay)()
                    Assert.Matches("id='scrollhere'[^>]*>[0-9/: ]+Service aborted here</a>", l.wb.DocumentText)
                    l.Close()
@@ -328,7 +328,7 @@ Public Class EventTests
                    Assert.True(f.btnSourceAppCancel.Enabled)
                    ' The worker takes cancelling once it has started.
                    Ui.WaitFor(Function() frmMain.bwSourceApp.WorkerSupportsCancellation)
-                   Ui.CallPrivate(f, "btnSourceAppEventsCancel_Click", f, EventArgs.Empty)
+                   Ui.CallPrivate(f, "btnSourceAppCancel_Click", f, EventArgs.Empty)
                    Assert.False(frmMain.bwSourceApp.IsBusy)
                    Ui.WaitFor(Function() False, 1)
                    Assert.Null(f.dgvSourceApp.DataSource)

@@ -50,7 +50,7 @@ Public Class ToolTests
 
                    ' A blank line is kept as an empty row.
                    File.AppendAllText(src, vbCrLf, Text.Encoding.Unicode)
-                   Ui.CallPrivate(f, "FixcsvFilesToolStripMenuItem_Click", f, EventArgs.Empty)
+                   Ui.CallPrivate(f, "miSourceFixcsvFiles_Click", f, EventArgs.Empty)
                    Assert.Equal("""""", File.ReadAllLines(src).Last())
                    For Each csv As String In {src, tgt}
                        Dim lines As String() = File.ReadAllLines(csv)
@@ -101,7 +101,7 @@ Public Class ToolTests
         Ui.Run(Sub()
                    Dim f As frmMain = Ui.FreshForm()
                    Dim cases As String = Path.GetDirectoryName(Ui.SampleCopy())
-                   Ui.CallPrivate(f, "ToolStripButton1_Click", f, EventArgs.Empty)
+                   Ui.CallPrivate(f, "btnOptions_Click", f, EventArgs.Empty)
                    Dim o As frmOptions = Application.OpenForms.OfType(Of frmOptions)().Single()
                    Assert.True(o.rbExtractDefault.Checked)
                    Assert.Equal("3", o.cbMonthsOfEvents.SelectedItem)
@@ -170,10 +170,10 @@ Public Class ToolTests
                    Dim f As frmMain = Ui.FreshForm()
                    Dim dir As String = Ui.SampleCopy()
                    Ui.CallPrivate(f, "CollectInfo", dir, False)
-                   Ui.Answering(DialogResult.No, Sub() Ui.CallPrivate(f, "cmsTargetDeleteFiles_Click", f, EventArgs.Empty))
+                   Ui.Answering(DialogResult.No, Sub() Ui.CallPrivate(f, "miTargetDeleteFiles_Click", f, EventArgs.Empty))
                    Assert.True(Directory.Exists(dir))
                    Assert.Equal("SRV1", f.strTargetName)
-                   Dim messages = Ui.Answering(DialogResult.Yes, Sub() Ui.CallPrivate(f, "cmsTargetDeleteFiles_Click", f, EventArgs.Empty))
+                   Dim messages = Ui.Answering(DialogResult.Yes, Sub() Ui.CallPrivate(f, "miTargetDeleteFiles_Click", f, EventArgs.Empty))
                    Assert.Contains("Are you sure you want to delete them?", String.Join(" ", messages))
                    Assert.False(Directory.Exists(dir))
                    Assert.Equal("", f.strTargetName)
