@@ -161,13 +161,13 @@ Class EventLoader
 
         Dim logRecord As MSUtil.ILogRecord
         Dim logRecordSet As MSUtil.ILogRecordset
-        Dim nbEvents As Integer
+        Dim nbColumns As Integer
 
         ' The setting plus one is padded to two digits to fit the 'yyyy-MM-dd' pattern. For
         ' example, a setting of 2 gives "03", so the literal becomes '0000-03-01'.
-        Dim intMonthsToCollect As String = CDbl(My.Settings.MonthsOfEventsToCollect) + 1
-        If Len(intMonthsToCollect) = 1 Then
-            intMonthsToCollect = "0" & intMonthsToCollect
+        Dim strMonthsToCollect As String = CDbl(My.Settings.MonthsOfEventsToCollect) + 1
+        If Len(strMonthsToCollect) = 1 Then
+            strMonthsToCollect = "0" & strMonthsToCollect
         End If
 
         ' "BW" reads the log backward, so rows arrive newest first.
@@ -178,7 +178,7 @@ Class EventLoader
             "WHERE (Sourcename LIKE 'SydeRel' OR Sourcename LIKE 'dblhook' OR Sourcename LIKE 'repdrv' OR Sourcename LIKE 'repkap' OR " & _
             "Sourcename LIKE 'DTCounters'OR Sourcename LIKE 'nsifiltr' OR Sourcename LIKE 'Storage Mirroring') " & _
             "AND TimeGenerated >= SUB( TO_LOCALTIME(SYSTEM_TIMESTAMP()), " & _
-            "TIMESTAMP('0000-" & intMonthsToCollect & "-01', 'yyyy-MM-dd') )"
+            "TIMESTAMP('0000-" & strMonthsToCollect & "-01', 'yyyy-MM-dd') )"
 
         Select Case EventLogType
             Case 1
@@ -192,11 +192,11 @@ Class EventLoader
         End Select
 
         logRecordSet = evtLogquery.Execute(sql, inputFormat)
-        nbEvents = logRecordSet.getColumnCount()
+        nbColumns = logRecordSet.getColumnCount()
         Dim dcEventTypeText As DataColumn = dsEvents.Tables(0).Columns.Add("EventTypeText")
 
         'Setting up the datasets columns
-        For i As Integer = 1 To nbEvents
+        For i As Integer = 1 To nbColumns
             dcEventTypeText = dsEvents.Tables(0).Columns.Add()
             dcEventTypeText.ColumnName = logRecordSet.getColumnName(i - 1)
         Next

@@ -281,10 +281,10 @@ Partial Friend Class ServerInfo
     End Sub
 
     Private Sub FindNonDefaultParams(ByVal strFile)
-        Dim strSearch As String, strCmp As String, strText As Object, strParam As String, arrWriteFailureCodes As ArrayList, objFileStreamReader As System.IO.StreamReader, arrNonDefaultLines As ArrayList
+        Dim strSearch As String, strCmp As String, strText As Object, strParam As String, arrDefaultParams As ArrayList, objFileStreamReader As System.IO.StreamReader, arrNonDefaultLines As ArrayList
         Dim strSep As String = "--Full DoubleTake Registry Output--"
         strText = ""
-        arrWriteFailureCodes = New ArrayList
+        arrDefaultParams = New ArrayList
         strParam = ""
         objFileStreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile)
         arrNonDefaultLines = New ArrayList
@@ -294,7 +294,7 @@ Partial Friend Class ServerInfo
         frmMain.StatusStripLabel.Text = "Getting non-default Double-Take parameters..."
         frmMain.Refresh()
         If InStr(DoubletakeVersion, ">5.1") Or InStr(DoubletakeVersion, ">5.0") Or InStr(DoubletakeVersion, ">4.5") Or InStr(DoubletakeVersion, ">5.2") Then
-            arrWriteFailureCodes = GetDtParamsArray()
+            arrDefaultParams = GetDtParamsArray()
         Else
             DTParameters &= "Parameter checking is only available for versions 4.5, 5.0, 5.1, and 5.2."
             DTParameters &= "</li></ul></li><br>"
@@ -334,7 +334,7 @@ Partial Friend Class ServerInfo
                 ' The name keeps its trailing space, so "AutoRemirror " matches only that exact
                 ' parameter and not a longer name that starts with it.
                 strCmp = Microsoft.VisualBasic.Left(strSearch, InStr(strSearch, " "))
-                For Each strText In arrWriteFailureCodes
+                For Each strText In arrDefaultParams
                     If Microsoft.VisualBasic.Left(strText, InStr(strText, " ")) = strCmp Then
                         ' The comparison is of the whole line, ignoring case, so any difference in
                         ' value or type marks the setting as non-default.

@@ -266,13 +266,13 @@ Partial Friend Class ServerInfo
     End Sub
 
     Sub GetEventLogs()
-        Dim strEtlFile As String
+        Dim strEvtxFile As String
         'Look for EVTX files
-        Dim arrEtlFiles() As String = Directory.GetFiles(DTInfoPath, "*.evtx", SearchOption.TopDirectoryOnly)
+        Dim arrEvtxFiles() As String = Directory.GetFiles(DTInfoPath, "*.evtx", SearchOption.TopDirectoryOnly)
         ' EVTX files take priority. The older EVT files below are read only when no EVTX file is
         ' present.
-        For Each strEtlFile In arrEtlFiles
-            LoadEventLogs(strEtlFile)
+        For Each strEvtxFile In arrEvtxFiles
+            LoadEventLogs(strEvtxFile)
         Next
         ' Did we find EVTX files? If so we're done processing the event logs
         If Directory.GetFiles(DTInfoPath, "*.evtx", SearchOption.TopDirectoryOnly).Length > 0 Then Exit Sub

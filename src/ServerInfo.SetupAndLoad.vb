@@ -240,16 +240,16 @@ Partial Class ServerInfo
         frmMain.StatusStripLabel.Text = "Fixing bad data in MSDReport"
         frmMain.Refresh()
 
-        Dim ClusterReader As StreamReader = My.Computer.FileSystem.OpenTextFileReader(file)
-        Do Until ClusterReader.EndOfStream
+        Dim FileReader As StreamReader = My.Computer.FileSystem.OpenTextFileReader(file)
+        Do Until FileReader.EndOfStream
             thisline += 1
             If thisline <> linenumber Then
-                output &= ClusterReader.ReadLine & vbNewLine
+                output &= FileReader.ReadLine & vbNewLine
             Else
-                ClusterReader.ReadLine()
+                FileReader.ReadLine()
             End If
         Loop
-        ClusterReader.Close()
+        FileReader.Close()
 
         System.IO.File.WriteAllText(file & ".new", output)
 

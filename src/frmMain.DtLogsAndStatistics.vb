@@ -94,7 +94,7 @@ Partial Public Class frmMain
     ''' Invoke at the end. intLineToHighlight is a zero-based line index and matches intLoop.
     ''' </summary>
     Private Sub OpenDtLogWithHighlightedLine(ByVal strFile As String, ByVal intLineToHighlight As Integer)
-        'get the contents from the D3TInfo file and stick it into a collection for sending to a new window.
+        'get the contents from the DTInfo file and stick it into a collection for sending to a new window.
         Dim objStreamReader As StreamReader
         objStreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile)
         Dim intLoop As Integer = 0
@@ -293,22 +293,19 @@ Partial Public Class frmMain
                     strLine = objStreamReader.ReadToEnd()
                     objStreamReader.Close()
 
-                    Dim A, B As Encoding
-                    Dim C As Byte()
-                    Dim D As Char()
-                    A = Encoding.Unicode
-                    B = Encoding.ASCII
-                    C = A.GetBytes(strLine)
+                    Dim unicode, ascii As Encoding
+                    Dim bytes As Byte()
+                    Dim chars As Char()
+                    unicode = Encoding.Unicode
+                    ascii = Encoding.ASCII
+                    bytes = unicode.GetBytes(strLine)
                     ' Characters outside ASCII become '?' in this conversion.
-                    C = Encoding.Convert(A, B, C)
+                    bytes = Encoding.Convert(unicode, ascii, bytes)
                     ' Convert the new byte[] into a char[] and then into a string.
-                    ' This is a slightly different approach to converting to illustrate
-                    ' the use of GetCharCount/GetChars.
-                    D = New [Char](B.GetCharCount(C, 0, C.Length) - 1) {}
-                    B.GetChars(C, 0, C.Length, D, 0)
-                    Dim oldstr = New [String](D)
+                    chars = New [Char](ascii.GetCharCount(bytes, 0, bytes.Length) - 1) {}
+                    ascii.GetChars(bytes, 0, bytes.Length, chars, 0)
 
-                    strLine = New [String](D)
+                    strLine = New [String](chars)
                     ' The log is overwritten in place, so later searches take the normal path for
                     ' this file.
                     My.Computer.FileSystem.WriteAllText(objFile, strLine, False)
@@ -599,7 +596,7 @@ Partial Public Class frmMain
 
     End Sub
 
-#Region "D3TInfo Navigation"
+#Region "DTInfo Navigation"
 
     Private Sub wbSourceInfo_Navigating(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserNavigatingEventArgs) Handles wbSourceInfo.Navigating
         ProcessWbFileDrop(True, e)

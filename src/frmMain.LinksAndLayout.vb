@@ -158,11 +158,11 @@ Partial Public Class frmMain
         strFile = Strings.Right(strFile, Len(strFile) - InStr(strFile, "_"))
         strSecond = Strings.Left(strFile, InStr(strFile, "_") - 1)
 
-        Dim objImBackTime As Date
+        Dim datDumpTime As Date
         ' The Date is built from the name's fields, whatever the current culture's date rules.
-        objImBackTime = New Date(strYear, strMonth, strDay, strHour, strMinute, strSecond)
+        datDumpTime = New Date(strYear, strMonth, strDay, strHour, strMinute, strSecond)
 
-        FindTimestampInDtLog(objImBackTime, objStrPath)
+        FindTimestampInDtLog(datDumpTime, objStrPath)
 
     End Sub
 
@@ -451,8 +451,8 @@ Partial Public Class frmMain
     Public Sub ClearSource()
         wbSourceInfo.Visible = True
         txtSourcePath.Text = "Select source DTInfo folder"
-        ' Restores the HTML held in strIntialBrowserText.
-        wbSourceInfo.DocumentText = strIntialBrowserText
+        ' Restores the HTML held in strInitialBrowserText.
+        wbSourceInfo.DocumentText = strInitialBrowserText
         dgvSourceApp.DataSource = Nothing
         dgvSourceSys.DataSource = Nothing
         EventLoader.CancelThread(bwSourceApp)

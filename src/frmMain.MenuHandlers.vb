@@ -12,7 +12,7 @@ Partial Public Class frmMain
     Public strStsviewer As String = My.Application.Info.DirectoryPath & "\stsviewer.exe"
     Public strStsviewer52 As String = My.Application.Info.DirectoryPath & "\stsviewer52.exe"
 
-    Dim strIntialBrowserText = ("<p>&nbsp;<p>&nbsp;<p style='margin-left: .5in'><font size=2>...or drag folder or .zip containing DTInfo here.</font>")
+    Dim strInitialBrowserText = ("<p>&nbsp;<p>&nbsp;<p style='margin-left: .5in'><font size=2>...or drag folder or .zip containing DTInfo here.</font>")
 
     ''' <summary>
     ''' Builds the HTML summary for one event table. It holds one link per ID that occurs, in the
@@ -198,17 +198,17 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub RunFile(ByVal strFilename As String, ByVal bolIsSource As Boolean)
 
-        Dim m_exists As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
+        Dim colFoundFiles As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
         Dim strLocation As String = ""
 
         If bolIsSource = False Then strLocation = txtTargetPath.Text
         If bolIsSource = True Then strLocation = txtSourcePath.Text
 
         Try
-            m_exists = My.Computer.FileSystem.GetFiles(strLocation, _
+            colFoundFiles = My.Computer.FileSystem.GetFiles(strLocation, _
                 FileIO.SearchOption.SearchAllSubDirectories, "*" & strFilename & "*")
 
-            System.Diagnostics.Process.Start(m_exists(0))
+            System.Diagnostics.Process.Start(colFoundFiles(0))
         Catch ex As Exception
             MsgBox("Couldn't find file """ & strFilename & """")
         End Try
@@ -296,16 +296,16 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub OpenLatestDTLog(ByVal bolIsSource As Boolean)
 
-        Dim m_exists As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
+        Dim colFoundFiles As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
         Dim fiFileToCheck As FileInfo
         Dim strLocationToCheck As String = IIf(bolIsSource, txtSourcePath.Text, txtTargetPath.Text)
         Dim DateOfNewestFile = DateTime.MinValue
         Dim strOutput As String = ""
 
-        m_exists = My.Computer.FileSystem.GetFiles(strLocationToCheck, _
+        colFoundFiles = My.Computer.FileSystem.GetFiles(strLocationToCheck, _
             FileIO.SearchOption.SearchTopLevelOnly, "*dtlog*")
 
-        For Each foundFile As String In m_exists
+        For Each foundFile As String In colFoundFiles
             'Now we'll check to make sure we haven't grabbed a dtlog-all.dtl file -- ever shown it to open this.
             If InStr(foundFile, "dtlogs-all.dtl") = 0 Then
 
@@ -342,13 +342,13 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub OpenAllDTLogs(ByVal bolIsSource As Boolean)
 
-        Dim m_exists As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
+        Dim colFoundFiles As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
         Dim strLocationToCheck As String = IIf(bolIsSource, txtSourcePath.Text, txtTargetPath.Text)
 
-        m_exists = My.Computer.FileSystem.GetFiles(strLocationToCheck, _
+        colFoundFiles = My.Computer.FileSystem.GetFiles(strLocationToCheck, _
         FileIO.SearchOption.SearchTopLevelOnly, "*dtlog*")
 
-        For Each foundFile As String In m_exists
+        For Each foundFile As String In colFoundFiles
 
             System.Diagnostics.Process.Start(foundFile)
 
@@ -509,17 +509,17 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub ShowContextMenu(ByVal cms As ContextMenuStrip)
 
-        Dim m_pointToShow As Point
-        m_pointToShow = New Point()
+        Dim pointToShow As Point
+        pointToShow = New Point()
 
         cms.Show()
 
         Try
-            If cms.Name = "cmsSource" Then m_pointToShow.X = Me.Left + (Me.SplitContainer2.SplitterDistance - Me.SplitContainer2.Panel1.Width + 50)
-            If cms.Name = "cmsTarget" Then m_pointToShow.X = Me.Left + Me.SplitContainer2.SplitterDistance + 50
-            m_pointToShow.Y = Me.Top + Me.SplitContainer2.Top + 100
+            If cms.Name = "cmsSource" Then pointToShow.X = Me.Left + (Me.SplitContainer2.SplitterDistance - Me.SplitContainer2.Panel1.Width + 50)
+            If cms.Name = "cmsTarget" Then pointToShow.X = Me.Left + Me.SplitContainer2.SplitterDistance + 50
+            pointToShow.Y = Me.Top + Me.SplitContainer2.Top + 100
 
-            cms.Location = m_pointToShow
+            cms.Location = pointToShow
         Catch ex As Exception
 
         End Try
@@ -692,14 +692,14 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Exports the first *_dbltake.db found to a .csv beside it, then opens the .csv in Excel.
     ''' rsviewer52.exe is used when that side's version begins with "5.2". At least one .db must be
-    ''' present, as m_exists(0) is read.
+    ''' present, as colFoundFiles(0) is read.
     ''' </summary>
     Private Sub OpenDblTakeDb(ByVal bolIsSource)
         'In order to open the .db file, 
         '1) Use \DTInfo\rsviewer(52).exe to open it to a temp .csv file.
         '2) Open that .csv file in excel
 
-        Dim m_exists As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
+        Dim colFoundFiles As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
         Dim strLocationToCheck As String = IIf(bolIsSource, txtSourcePath.Text, txtTargetPath.Text)
         Dim strCSVFilePath, strArguments As String
         Dim strRSVIEWERExePath As String = ""
@@ -718,16 +718,16 @@ Partial Public Class frmMain
             End If
         End If
 
-        m_exists = My.Computer.FileSystem.GetFiles(strLocationToCheck, _
+        colFoundFiles = My.Computer.FileSystem.GetFiles(strLocationToCheck, _
               FileIO.SearchOption.SearchTopLevelOnly, "*_dbltake.db")
 
         ' Example: "X_dbltake.db" gives the arguments /e "...\X_dbltake.db"
         ' "...\X_dbltake.db.csv".
-        strCSVFilePath = """" & m_exists(0) & ".csv"""
-        strArguments = "/e " & """" & m_exists(0) & """" & " " & strCSVFilePath
+        strCSVFilePath = """" & colFoundFiles(0) & ".csv"""
+        strArguments = "/e " & """" & colFoundFiles(0) & """" & " " & strCSVFilePath
 
         ' An existing .csv is reused and not exported again.
-        If My.Computer.FileSystem.FileExists(m_exists(0) & ".csv") = False Then
+        If My.Computer.FileSystem.FileExists(colFoundFiles(0) & ".csv") = False Then
             System.Diagnostics.Process.Start(strRSVIEWERExePath, strArguments)
         End If
         System.Diagnostics.Process.Start("excel.exe", strCSVFilePath)

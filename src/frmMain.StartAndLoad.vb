@@ -125,7 +125,7 @@ Partial Public Class frmMain
                     End If
                     ' Loading only a source resets the target pane to the initial text, and the
                     ' reverse applies below.
-                    wbTargetInfo.DocumentText = strIntialBrowserText
+                    wbTargetInfo.DocumentText = strInitialBrowserText
                 End If
 
                 If LCase(Microsoft.VisualBasic.Left(CliItem, 7)) = "/target" Then
@@ -135,12 +135,12 @@ Partial Public Class frmMain
                     Else
                         CollectInfo(strArgument, False)
                     End If
-                    wbSourceInfo.DocumentText = strIntialBrowserText
+                    wbSourceInfo.DocumentText = strInitialBrowserText
                 End If
             Next
         Else
-            wbSourceInfo.DocumentText = strIntialBrowserText
-            wbTargetInfo.DocumentText = strIntialBrowserText
+            wbSourceInfo.DocumentText = strInitialBrowserText
+            wbTargetInfo.DocumentText = strInitialBrowserText
         End If
 
     End Sub

@@ -11,7 +11,7 @@ Partial Public Class frmMain
     Public Sub ClearTarget()
         wbTargetInfo.Visible = True
         txtTargetPath.Text = "Select target DTInfo folder"
-        wbTargetInfo.DocumentText = strIntialBrowserText
+        wbTargetInfo.DocumentText = strInitialBrowserText
         dgvTargetApp.DataSource = Nothing
         dgvTargetSys.DataSource = Nothing
         ' CancelThread blocks until the worker has stopped, so later fields are reset with no load
