@@ -57,16 +57,16 @@ Class EventLoader
 
         ' Only types 1 to 4 select a worker. Any other value leaves eventsThread Nothing.
         Select Case EventLogType
-            Case 1
+            Case LogType.SourceApplication
                 frmMain.dgvSourceApp.DataSource = Nothing
                 eventsThread = frmMain.bwSourceApp
-            Case 2
+            Case LogType.SourceSystem
                 frmMain.dgvSourceSys.DataSource = Nothing
                 eventsThread = frmMain.bwSourceSys
-            Case 3
+            Case LogType.TargetApplication
                 frmMain.dgvTargetApp.DataSource = Nothing
                 eventsThread = frmMain.bwTargetApp
-            Case 4
+            Case LogType.TargetSystem
                 frmMain.dgvTargetSys.DataSource = Nothing
                 eventsThread = frmMain.bwTargetSys
         End Select
@@ -181,13 +181,13 @@ Class EventLoader
             "TIMESTAMP('0000-" & strMonthsToCollect & "-01', 'yyyy-MM-dd') )"
 
         Select Case EventLogType
-            Case 1
+            Case LogType.SourceApplication
                 dsEvents.DataSetName = "SourceAppEvents"
-            Case 2
+            Case LogType.SourceSystem
                 dsEvents.DataSetName = "SourceSysEvents"
-            Case 3
+            Case LogType.TargetApplication
                 dsEvents.DataSetName = "TargetAppEvents"
-            Case 4
+            Case LogType.TargetSystem
                 dsEvents.DataSetName = "TargetSysEvents"
         End Select
 

@@ -323,8 +323,8 @@ Partial Friend Class ServerInfo
                                 sTmp &= "<b>CDP Config:</b><ul>" & vbCrLf & "<li><b>Enabled: </b>" & WebUtility.HtmlEncode(iterator.Current.Value) & "</li>" & vbCrLf
                             Case "/JobBase/XmlCreateData/ConfigCdp/window/uom"
                                 ' "<RetentionPolicy>" is a placeholder. The window value is read
-                                ' after the unit, so it is put in front of it at 232. For example,
-                                ' uom "Days" and value "7" give "7 Days".
+                                ' after the unit, so the value case below puts it in front. For
+                                ' example, uom "Days" and value "7" give "7 Days".
                                 sTmp &= "<li><b>Retention Policy: </b><RetentionPolicy> " & WebUtility.HtmlEncode(iterator.Current.Value) & "</li>" & vbCrLf
                             Case "/JobBase/XmlCreateData/ConfigCdp/window/value"
                                 Dim sString As String = WebUtility.HtmlEncode(iterator.Current.Value)
@@ -401,7 +401,7 @@ vbTab & "if (document.all(i).id != '') document.all(i).style.display = 'none';" 
 
     ''' <summary>
     ''' The order of this list is the display order. SourceName must come first because it opens the
-    ''' span that 245 closes. The ConfigCdp entries must stay in this sequence because enabled opens
+    ''' span that WriteJobsPage closes after each file's properties. The ConfigCdp entries must stay in this sequence because enabled opens
     ''' the list, value fills the uom placeholder, and stateUpdateFailed closes the list.
     ''' </summary>
     Public Function GetBackupJobProperties()

@@ -706,15 +706,15 @@ Partial Public Class frmMain
 
         If bolIsSource = True Then
             If Strings.Left(strSourceVersion, 3) = "5.2" Then
-                strRSVIEWERExePath = My.Application.Info.DirectoryPath & "\rsviewer52.exe"
+                strRSVIEWERExePath = strRsviewer52
             Else
-                strRSVIEWERExePath = My.Application.Info.DirectoryPath & "\rsviewer.exe"
+                strRSVIEWERExePath = strRsviewer
             End If
         Else
             If Strings.Left(strTargetVersion, 3) = "5.2" Then
-                strRSVIEWERExePath = My.Application.Info.DirectoryPath & "\rsviewer52.exe"
+                strRSVIEWERExePath = strRsviewer52
             Else
-                strRSVIEWERExePath = My.Application.Info.DirectoryPath & "\rsviewer.exe"
+                strRSVIEWERExePath = strRsviewer
             End If
         End If
 
