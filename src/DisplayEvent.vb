@@ -152,7 +152,7 @@ Public Class DisplayEvent
 
     Private Sub btnCopy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnCopy.Click
         ' InnerText copies the rendered text without the HTML tags.
-        Clipboard.SetDataObject(CStr(Me.wbDisplayEvent.Document.Body.InnerText), True)
+        Clipboard.SetDataObject(Me.wbDisplayEvent.Document.Body.InnerText, True)
     End Sub
 
     Private Sub GetNextOrPreviousEvent(ByVal bolIsNext As Boolean)

@@ -58,7 +58,7 @@ Partial Class ServerInfo
 
                 ' Reads the values of one monitor key until UseShareFile, so that value has to
                 ' come last in the key's values.
-                Do Until (1 = 0)
+                Do
 
                     ' lookAhead holds a line already read while joining a multi-string value, so
                     ' it must be handled before another line is read.
@@ -132,7 +132,7 @@ Partial Class ServerInfo
 
         Dim strLine As String = ""
 
-        Do Until (1 = 0)
+        Do
             strLine = rdr.ReadLine
             If InStr(strLine, strDotNetHive, CompareMethod.Binary) Then
                 strLine = Trim(Replace(strLine, strDotNetHive, "", 1, -1, CompareMethod.Binary))
@@ -167,7 +167,7 @@ Partial Class ServerInfo
             currLine = rdr.ReadLine
 
             If Trim(currLine) = strNsiHive & "\Double-Take\CurrentVersion\Connections" Then
-                Do Until (1 = 0)
+                Do
                     ' Leaving the hive, reaching the Failover or DCRetryList key, or the end of the
                     ' file ends the Connections section.
                     If currLine Is Nothing Or (Not InStr(currLine, "HKEY_LOCAL_MACHINE\Software\", CompareMethod.Binary) = 0 And _
@@ -196,7 +196,7 @@ Partial Class ServerInfo
                         currLine = Replace(currLine, "\TargetState", "", 1, -1, CompareMethod.Binary)
                         strVirtualTargets = strVirtualTargets & "<li><b>" & currLine & "</b>"
 
-                        Do Until (1 = 0)
+                        Do
 
                             currLine = rdr.ReadLine
                             ' EndOfStream is checked after ReadLine, so the file's last line is
@@ -238,7 +238,6 @@ Partial Class ServerInfo
         Dim intNumber As UInt32
         Dim strTargetState As String = ""
         Dim intLeft As Integer = 0
-        Dim intRight As Integer = 0
 
         ' The list index equals the bit number in the TargetState value.
         arrStateList.Add(" (Mirroring)")              'bit 0 = 0, bit 1 = 1, etc.
@@ -341,7 +340,6 @@ Partial Class ServerInfo
     Private Sub ProcessClusterLog(ByVal file As String)
         Dim strLine As String = ""
         Dim strGUID As String = ""
-        Dim intCounter = 0
         Dim currRow As DataRow
         Dim strPrettyName As String = ""
         Dim wholeText As String = ""
@@ -396,8 +394,8 @@ Partial Class ServerInfo
         rdr.Close()
 
         For Each currRow In dtGuidResource.Rows
-            strGUID = CType(currRow("GUID"), String)
-            strPrettyName = CType(currRow("Name"), String)
+            strGUID = currRow("GUID")
+            strPrettyName = currRow("Name")
             ' Each GUID is replaced everywhere, case-sensitive, with its resource name.
             wholeText = Replace(wholeText, strGUID, strPrettyName, 1, -1, CompareMethod.Binary)
         Next
@@ -420,7 +418,7 @@ Partial Class ServerInfo
         Dim currLine As String
 
         Dim rdr As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(strFile)
-        Do Until (1 = 0)
+        Do
             currLine = rdr.ReadLine
             If InStr(currLine, " started at ") Then                'prep the "DFO.exe started at ..." and "Double-Take Availability Version .." lines
                 arrOfInterest.Add(currLine)

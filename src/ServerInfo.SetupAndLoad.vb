@@ -223,9 +223,7 @@ Partial Class ServerInfo
     End Function
 
     Public Function GetFileSize(ByVal filename As String)
-        Dim fi As New System.IO.FileInfo(filename)
-        Dim bytes As Long = fi.Length
-        Return bytes
+        Return New System.IO.FileInfo(filename).Length
     End Function
 
     ''' <summary>
@@ -234,7 +232,6 @@ Partial Class ServerInfo
     Public Sub FixXmlWithInvalidChars(ByVal file, ByVal linenumber)
         Dim thisline As Integer
         Dim output As String = ""
-        Dim newline As String = ""
         Dim name As String = ""
 
         frmMain.StatusStripLabel.Text = "Fixing bad data in MSDReport"

@@ -497,9 +497,6 @@ Partial Public Class frmMain
     ''' Application references are released.
     ''' </summary>
     Private Sub Csv2Xls(ByVal strFilename)
-        Dim strTemp As String
-        strTemp = strFilename
-
         'opens up the statistic file in excel and saves it as an excel xls file
         Dim oMacroXls As Microsoft.Office.Interop.Excel.Workbook
         Dim oStatsXls As Microsoft.Office.Interop.Excel.Workbook
@@ -515,7 +512,7 @@ Partial Public Class frmMain
         oXLWorkBooks = oXL.Workbooks
         ' The macro workbook must be open because Run names the macro through it.
         oMacroXls = oXLWorkBooks.Open(strMacroFile)
-        oStatsXls = oXLWorkBooks.Open(strTemp)
+        oStatsXls = oXLWorkBooks.Open(strFilename)
         ' Suppresses Excel prompts during the macro and during the SaveAs over the temp file.
         oXL.DisplayAlerts = False
         oXL.Run("StatsMacro.xls!stats")
@@ -525,7 +522,7 @@ Partial Public Class frmMain
         Dim strXlsFilepath As String
         Dim strTempFilepath As String
         ' Swaps the last three characters, so "x_statistic.csv" becomes "x_statistic.xls".
-        strXlsFilepath = Strings.Left(strTemp, Len(strTemp) - 3) & "xls"
+        strXlsFilepath = Strings.Left(strFilename, Len(strFilename) - 3) & "xls"
         'save it as a dissimilar file due to the fact that DeleteFile does not refresh soon enough to allow an overwrite.
         strTempFilepath = My.Computer.FileSystem.GetTempFileName
         Try

@@ -57,7 +57,7 @@ Partial Public Class frmMain
         If My.Application.CommandLineArgs.Count = 2 Then
             Dim bSourceMsg As Boolean
             bSourceMsg = (InStr(LCase(My.Application.CommandLineArgs(0)), "/source") <> 0)
-            Dim strMsg As String = Trim(My.Application.CommandLineArgs(1).ToString())
+            Dim strMsg As String = Trim(My.Application.CommandLineArgs(1))
 
             ' The lookup by assembly name includes this process, so more than one match means
             ' another copy is already running.
@@ -228,15 +228,13 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub CollectInfo(ByVal strDirPath As String, ByVal bolIsSource As Boolean)
-        ' bIsSource is always True, so the ElseIf branch runs for every source load.
-        Dim bIsSource As Boolean = True
         Me.Cursor = Cursors.WaitCursor
         Dim objServerInfo As New ServerInfo
         If bolIsSource = False Then
             strTargetPath = strDirPath
             objServerInfo.IsSource = False
             tabEvents.SelectedTab = tabTargetApp
-        ElseIf bolIsSource = bIsSource Then
+        Else
             strSourcePath = strDirPath
             objServerInfo.IsSource = True
             tabEvents.SelectedTab = tabSourceApp
@@ -288,7 +286,7 @@ Partial Public Class frmMain
         Dim FileList() As String
         If e.Data.GetDataPresent(DataFormats.FileDrop) = False Then Exit Sub
         FileList = CType(e.Data.GetData(DataFormats.FileDrop), String())
-        strDir = FileList(0).ToString
+        strDir = FileList(0)
         ' Only the first dropped item is used. This ".zip" test is case-sensitive, unlike the
         ' command-line check.
         If Microsoft.VisualBasic.Right(strDir, 4) = ".zip" Then
