@@ -401,8 +401,9 @@ vbTab & "if (document.all(i).id != '') document.all(i).style.display = 'none';" 
 
     ''' <summary>
     ''' The order of this list is the display order. SourceName must come first because it opens the
-    ''' span that WriteJobsPage closes after each file's properties. The ConfigCdp entries must stay in this sequence because enabled opens
-    ''' the list, value fills the uom placeholder, and stateUpdateFailed closes the list.
+    ''' span that WriteJobsPage closes after each file's properties. The ConfigCdp entries must stay
+    ''' in this sequence because enabled opens the list, value fills the uom placeholder, and
+    ''' stateUpdateFailed closes the list.
     ''' </summary>
     Public Function GetBackupJobProperties()
         Dim al As New ArrayList
